@@ -78,6 +78,7 @@ Public Class ModbusTcp
 
     Public Function StartUSR() As Boolean
         runThread = New Thread(AddressOf Run_Thread)
+        runThread.IsBackground = True
         runThread.Start()
     End Function
 

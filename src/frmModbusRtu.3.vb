@@ -77,9 +77,10 @@ Partial Public Class frmModbusRtu
             ' DTR and RTS are driven low after opening.
             moRS232.Dtr = False '置dtr为false
             moRS232.Rts = False
-            If moRS232.IsOpen = True Then '如果串口已打开
+            If moRS232.IsOpen = True And (RecDataThread Is Nothing OrElse Not RecDataThread.IsAlive) Then '如果串口已打开
                 RecDataThread = New Thread(AddressOf RecData_Thread)
-                ' The receive thread is started only when the port actually opened.
+                ' The receive thread is started only when the port actually opened and no receive
+                ' thread runs yet: a second one would take bytes from the first.
                 RecDataThread.Start()         '启动数据接收线程
             End If
         Catch ex As Exception '串口打开失败
@@ -149,7 +150,7 @@ Partial Public Class frmModbusRtu
         End If
     End Function
 
-    Private Sub GetIP()
+    Private Sub GetIP() Handles btnConnect2.Click
         ' The request is the ten ASCII bytes CONFIG_GET, two zero bytes and a command byte: 1 for
         ' base settings, 2 for the receive map, 3 for the send map. It is 13 bytes in all.
         Dim sendBytes(100) As Byte
@@ -274,7 +275,7 @@ Partial Public Class frmModbusRtu
         PanelCMB232.Left = 200
     End Sub
 
-    Private Sub btnSetBase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSetBase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetBase.Click
         Dim sendBytes(200) As Byte
         sendBytes(0) = &H43 'C
         sendBytes(1) = &H4F 'O
@@ -340,7 +341,7 @@ Partial Public Class frmModbusRtu
 
     End Sub
 
-    Private Sub btnSetRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSetRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetRec.Click
         Dim sendBytes(340) As Byte
         sendBytes(0) = &H43 'C
         sendBytes(1) = &H4F 'O
@@ -367,7 +368,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnSetSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSetSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetSend.Click
         Dim sendBytes(340) As Byte
         sendBytes(0) = &H43 'C
         sendBytes(1) = &H4F 'O
@@ -393,7 +394,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnReadRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnReadRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadRec.Click
         Dim sendBytes(100) As Byte
         sendBytes(0) = &H43 'C
         sendBytes(1) = &H4F 'O
@@ -526,7 +527,7 @@ Partial Public Class frmModbusRtu
         Return rstr
     End Function
 
-    Private Sub btnReadSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnReadSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadSend.Click
         Dim sendBytes(100) As Byte
         sendBytes(0) = &H43 'C
         sendBytes(1) = &H4F 'O
@@ -611,7 +612,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen1.Click
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Filter = "All files (*.*)|*.*"
 

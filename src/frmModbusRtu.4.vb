@@ -100,7 +100,7 @@ Partial Public Class frmModbusRtu
     End Function
 
 
-    Private Sub btnOpen2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnOpen2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen2.Click
 
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Filter = "All files (*.*)|*.*"
@@ -435,14 +435,15 @@ Partial Public Class frmModbusRtu
     End Sub
 
 
-    Private Sub btnConnect_Click_1(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub btnConnect_Click_1(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnConnect.Click
         TreeViewDevices.Nodes.Clear()
         dlgConnect.cmbDeviceType.SelectedIndex = 0
         If dlgConnect.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' An open port is closed before ConnectDevice opens gComNum.
+            ' An open port is closed before ConnectDevice opens the port just chosen.
             If moRS232.IsOpen = True Then
                 moRS232.Close()
             End If
+            gComNum = dlgConnect.cmbCom.SelectedIndex + 1
             ConnectDevice(gComNum)
         End If
     End Sub
@@ -452,7 +453,7 @@ Partial Public Class frmModbusRtu
 
     End Sub
 
-    Private Sub TreeViewDevices_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub TreeViewDevices_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeViewDevices.AfterSelect
         labItems.Text = e.Node.Text
         ' Matched on the exact node text, including the spelling "Recieve CAN". Renaming a node
         ' without changing it here leaves the view unchanged.
@@ -492,7 +493,7 @@ Partial Public Class frmModbusRtu
     Private Sub Panel13_Paint(ByVal sender As System.Object, ByVal e As Windows.Forms.PaintEventArgs)
     End Sub
 
-    Private Sub ListViewComm_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListViewComm_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewComm.SelectedIndexChanged
         Dim selItems As System.Windows.Forms.ListView.SelectedListViewItemCollection
         selItems = ListViewComm.SelectedItems
         txtComEdit.Visible = False
@@ -584,7 +585,7 @@ Partial Public Class frmModbusRtu
 
     End Function
 
-    Private Sub btnUpLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUpLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpLoad.Click
 
         ' Blocks are requested one at a time, and each reply is handled before the next request.
         ' The first failure stops the sequence, leaving only the earlier blocks shown.

@@ -70,7 +70,7 @@ Partial Public Class frmModbusRtu
         Next
         Return d
     End Function
-    Private Sub ListViewSend_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListViewSend_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewSend.SelectedIndexChanged
         For Each p As ListViewItem In ListViewSend.SelectedItems
             labSendGroup.Text = p.SubItems(0).Text
             txtSendID.Text = p.SubItems(1).Text
@@ -86,7 +86,7 @@ Partial Public Class frmModbusRtu
     End Sub
 
 
-    Private Sub ListViewRec_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ListViewRec_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewRec.SelectedIndexChanged
 
         For Each p As ListViewItem In ListViewRec.SelectedItems
             labRecGroup.Text = p.SubItems(0).Text
@@ -102,7 +102,7 @@ Partial Public Class frmModbusRtu
     ''' Each edit handler copies the control's value into every selected row of its table and
     ''' colours a row with UpdateColor only when its text actually changed.
     ''' </summary>
-    Private Sub txtSendID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSendID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSendID.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(1).Text
@@ -114,7 +114,7 @@ Partial Public Class frmModbusRtu
 
     End Sub
 
-    Private Sub cmbSendFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSendFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSendFormat.SelectedIndexChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(2).Text
@@ -126,7 +126,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub cmbSendType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSendType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSendType.SelectedIndexChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(3).Text
@@ -137,7 +137,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtSendAddr_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSendAddr_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSendAddr.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(4).Text
@@ -148,7 +148,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtSendLen_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSendLen_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSendLen.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(5).Text
@@ -159,7 +159,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub cmbSendTrace_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSendTrace_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSendTrace.SelectedIndexChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(6).Text
@@ -170,7 +170,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtSendTimer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtSendTimer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSendTimer.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewSend.SelectedItems
             oldString = p.SubItems(7).Text
@@ -181,7 +181,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtRecID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRecID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRecID.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewRec.SelectedItems
             oldString = p.SubItems(1).Text
@@ -192,7 +192,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub cmbRecFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbRecFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRecFormat.SelectedIndexChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewRec.SelectedItems
             oldString = p.SubItems(2).Text
@@ -203,7 +203,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub cmbRecType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbRecType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRecType.SelectedIndexChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewRec.SelectedItems
             oldString = p.SubItems(3).Text
@@ -214,7 +214,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtRecAddr_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRecAddr_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRecAddr.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewRec.SelectedItems
             oldString = p.SubItems(4).Text
@@ -225,7 +225,7 @@ Partial Public Class frmModbusRtu
         Next p
     End Sub
 
-    Private Sub txtRecLen_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRecLen_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRecLen.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewRec.SelectedItems
             oldString = p.SubItems(5).Text
@@ -237,7 +237,7 @@ Partial Public Class frmModbusRtu
     End Sub
 
 
-    Private Sub txtComEdit_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtComEdit_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtComEdit.TextChanged
         Dim oldString As String
         For Each p As ListViewItem In ListViewComm.SelectedItems
             oldString = p.SubItems(1).Text
@@ -277,7 +277,7 @@ Partial Public Class frmModbusRtu
     ''' serial/CAN speeds (command 1). The first frame that gets no reply within Wait's timeout ends
     ''' the sequence, so the frames after it are never sent.
     ''' </summary>
-    Private Sub btnDownLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDownLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownLoad.Click
         If (ListViewRec.Items.Count > 0) Then
             ' Sleep takes milliseconds, so this pauses READ_BUFFER_SIZE ms before the frame.
             Threading.Thread.Sleep(READ_BUFFER_SIZE)
@@ -498,7 +498,7 @@ Partial Public Class frmModbusRtu
     ''' New transmit row defaults: ID 0, format 0, type 0, address 100, length 0, trace 0, timer 0.
     ''' The group number is the row count plus 1.
     ''' </summary>
-    Private Sub btnSendAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSendAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendAdd.Click
         Dim i As Short
         i = ListViewSend.Items.Count
         Me.ListViewSend.Items.Add((i + 1).ToString)
@@ -517,7 +517,7 @@ Partial Public Class frmModbusRtu
     ''' <summary>
     ''' Adds a receive row with the group number count + 1 and all five fields set to 0.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim i As Short
         i = ListViewRec.Items.Count
         Me.ListViewRec.Items.Add((i + 1).ToString)
@@ -560,7 +560,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAs.Click
         Dim s As String
         s = ""
         s = "[Setting]" + vbCrLf

@@ -1,7 +1,7 @@
 Partial Public Class frmModbusRtu
     Inherits Form
 
-    Private Sub btnOpen_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOpen_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Filter = "All files (*.cfg)|*.mrc"
         OpenFileDialog1.FilterIndex = 2
@@ -55,14 +55,14 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnSendDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSendDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendDelete.Click
         Dim li As ListViewItem
         For Each li In ListViewSend.SelectedItems
             li.Remove()
         Next
     End Sub
 
-    Private Sub btnRecDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRecDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecDelete.Click
         Dim li As ListViewItem
         For Each li In ListViewRec.SelectedItems
             li.Remove()
@@ -70,14 +70,15 @@ Partial Public Class frmModbusRtu
     End Sub
 
 
-    Private Sub btnDownApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDownApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownApp.Click
         ProgressBar1.Value = 0
         PanelDownPro.Visible = True
+        PanelDownPro.BringToFront()
         ' This only prepares the panel; the transfer starts from btnOpenFile_Click.
         labSn.Text = "DeviceSN:" + mdeviceSn
     End Sub
 
-    Private Sub btnOpenFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOpenFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenFile.Click
         If Not downApp() Then
             MsgBox("down app fault", 0)
         Else
@@ -234,7 +235,7 @@ Partial Public Class frmModbusRtu
     Private Sub frmModbusRtu_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
     End Sub
 
-    Private Sub btnWriteSn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnWriteSn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWriteSn.Click
         Dim buf(18) As Byte
         ' The frame is 0x0A, 0x05, length 0x10, then the 16 characters of str, 19 bytes in all.
         ' The reply must also reach 19 bytes.
@@ -294,8 +295,8 @@ Partial Public Class frmModbusRtu
                     ' The version is big-endian hundredths: bytes 0x01 0x2C give 300, shown as
                     ' "3", and 215 shows as "2.15".
                     HardVer = inBuf(2) * 256 + inBuf(3)
-                    labVer.Text = Format(HardVer / 100, "###0.##")
-                    labVer_V3.Text = Format(HardVer / 100, "###0.##")
+                    labVer.Text = Strings.Format(HardVer / 100, "###0.##")
+                    labVer_V3.Text = Strings.Format(HardVer / 100, "###0.##")
                     ' Bytes 4 to 10 are seven characters of device type.
                     Label55.Text = "设备类型: " & Chr(inBuf(4)) & Chr(inBuf(5)) & Chr(inBuf(6)) & Chr(inBuf(7)) & Chr(inBuf(8)) & Chr(inBuf(9)) & Chr(inBuf(10))
                     Label58.Text = "SN:GC"
@@ -407,7 +408,7 @@ Partial Public Class frmModbusRtu
 
     End Sub
 
-    Private Sub btnDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefault.Click
         SetDefault()
     End Sub
 
@@ -458,7 +459,7 @@ Partial Public Class frmModbusRtu
         txtEndSign.Text = "00"
     End Sub
 
-    Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
         If Not ReadCFG() Then
             MsgBox("读取参数失败！", 0)
         Else
@@ -466,7 +467,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWrite.Click
         Dim i As Integer, crc As Integer
 
         vWrite(0) = &H1
@@ -602,16 +603,16 @@ Partial Public Class frmModbusRtu
         mCFG(4) = Convert.ToByte(nudOffSetAddr.Value)
     End Sub
 
-    Private Sub nudAddrLen_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub nudAddrLen_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudAddrLen.ValueChanged
         mCFG(5) = Convert.ToByte(nudAddrLen.Value)
     End Sub
 
-    Private Sub nudIntervalNUM_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub nudIntervalNUM_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nudIntervalNUM.ValueChanged
         mCFG(6) = Convert.ToByte(nudIntervalNUM.Value)
     End Sub
 
 
-    Private Sub txtStartSign_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtStartSign_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtStartSign.TextChanged
         txtStartSign.Text = Trim(txtStartSign.Text)
         ' Text that fails CHKdat leaves mCFG(24) unchanged.
         If CHKdat(txtStartSign.Text.ToUpper()) Then
@@ -620,7 +621,7 @@ Partial Public Class frmModbusRtu
             MsgBox("数据格式错误！", 0)
         End If
     End Sub
-    Private Sub txtEndSign_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtEndSign_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEndSign.TextChanged
         txtEndSign.Text = Trim(txtEndSign.Text)
         If CHKdat(txtEndSign.Text.ToUpper()) Then
             mCFG(25) = HexToDec(txtEndSign.Text.ToUpper())

@@ -357,11 +357,11 @@ Partial Public Class frmModbusRtu
             moRS232.Open()
             moRS232.Dtr = False
             moRS232.Rts = False
-            If moRS232.IsOpen Then
+            If moRS232.IsOpen And (RecDataThread Is Nothing OrElse Not RecDataThread.IsAlive) Then
                 '线程设置
 
                 RecDataThread = New Threading.Thread(AddressOf RecData_Thread)
-                ' The receive thread starts only when the port actually opened.
+                ' The receive thread starts only when the port actually opened and none runs yet.
                 RecDataThread.Start()
             End If
         Catch ex As Exception
