@@ -567,7 +567,7 @@ Partial Public Class frmModbusRtu
         ' Saves ListViewComm rows 0, 2, 3 and 4, the same rows the download sends.
         s += "RS233/485 Baud=" + ListViewComm.Items(0).SubItems(1).Text + vbCrLf
         s += "ByteSize=" + ListViewComm.Items(2).SubItems(1).Text + vbCrLf
-        s += "CANBaudrate=" + ListViewComm.Items(3).SubItems(1).Text + vbCrLf
+        s += "StopBits=" + ListViewComm.Items(3).SubItems(1).Text + vbCrLf
         s += "CAN Baudrate=" + ListViewComm.Items(4).SubItems(1).Text + vbCrLf
         s += "[Receive CAN]" + vbCrLf
         s += listRecToStr_S() + vbCrLf

@@ -3,7 +3,7 @@ Partial Public Class frmModbusRtu
 
     Private Sub btnOpen_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         OpenFileDialog1.InitialDirectory = Application.StartupPath
-        OpenFileDialog1.Filter = "All files (*.cfg)|*.mrc"
+        OpenFileDialog1.Filter = "All files (*.cfg)|*.cfg"
         OpenFileDialog1.FilterIndex = 2
         OpenFileDialog1.RestoreDirectory = True
         OpenFileDialog1.FileName = ""
