@@ -8,6 +8,8 @@ Imports System.Net.Sockets
 ''' </summary>
 Public Class ModbusServer
     Public Registers(65535) As UShort
+    ''' <summary>The function code of each request, in order.</summary>
+    Public Functions As New List(Of Byte)
     Private mListener As TcpListener
 
     Public Sub New(ByVal port As Integer)
@@ -19,10 +21,6 @@ Public Class ModbusServer
         Dim t As New System.Threading.Thread(AddressOf Accept)
         t.IsBackground = True
         t.Start()
-    End Sub
-
-    Public Sub [Stop]()
-        mListener.Stop()
     End Sub
 
     Private Sub Accept()
@@ -59,6 +57,7 @@ Public Class ModbusServer
     Private Function Handle(ByVal p() As Byte) As Byte()
         Dim addr As Integer = If(p.Length > 2, p(1) * 256 + p(2), 0)
         Dim addrs As New List(Of Integer)
+        Functions.Add(p(0))
         Select Case p(0)
             Case 3, 4
                 addrs.AddRange(Enumerable.Range(addr, p(3) * 256 + p(4)))

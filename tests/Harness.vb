@@ -5,7 +5,7 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Runs the program's windows on an STA thread under the X display. A timer, which runs inside
+''' Runs the program's windows on one STA thread under the X display. A timer, which runs inside
 ''' every modal loop and DoEvents of the program, closes the message boxes (keeping their text),
 ''' fills in the file dialogs and runs the queued steps in order.
 ''' </summary>
@@ -13,6 +13,9 @@ Module Ui
     Public Boxes As New List(Of String)
     Private mSteps As New Queue(Of Func(Of Boolean))
     Private mFiles As New Queue(Of KeyValuePair(Of FileDialog, String))
+    ''' <summary>One STA thread runs every window, as the program's one thread does.</summary>
+    Private mThread As Thread
+    Private mWork As New System.Collections.Concurrent.BlockingCollection(Of Action)
 
     ''' <summary>Queues a step; the timer calls it until it returns True.</summary>
     Sub [Then](ByVal stepDone As Func(Of Boolean))
@@ -26,21 +29,31 @@ Module Ui
 
     Sub Run(ByVal body As Action, Optional ByVal seconds As Integer = 30)
         Dim err As Exception = Nothing
+        Dim done As New ManualResetEvent(False)
         Boxes.Clear()
-        Dim t As New Thread(Sub()
-                                Dim timer As New Windows.Forms.Timer With {.Interval = 50}
-                                AddHandler timer.Tick, AddressOf Answer
-                                timer.Start()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                                timer.Stop()
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        If Not t.Join(seconds * 1000) Then Throw New TimeoutException("the window did not finish: " & String.Join("|", Boxes) & " / " & String.Join("|", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & f.Visible)))
+        If mThread Is Nothing Then
+            mThread = New Thread(Sub()
+                                     For Each a As Action In mWork.GetConsumingEnumerable()
+                                         a()
+                                     Next
+                                 End Sub)
+            mThread.IsBackground = True
+            mThread.SetApartmentState(ApartmentState.STA)
+            mThread.Start()
+        End If
+        mWork.Add(Sub()
+                      Dim timer As New Windows.Forms.Timer With {.Interval = 50}
+                      AddHandler timer.Tick, AddressOf Answer
+                      timer.Start()
+                      Try
+                          body()
+                      Catch ex As Exception
+                          err = ex
+                      End Try
+                      timer.Dispose()
+                      done.Set()
+                  End Sub)
+        If Not done.WaitOne(seconds * 1000) Then Throw New TimeoutException("the window did not finish: " & String.Join("|", Boxes))
         mSteps.Clear()
         mFiles.Clear()
         If err IsNot Nothing Then Throw New Exception(err.ToString())
