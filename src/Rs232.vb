@@ -80,11 +80,23 @@ Public Class Rs232
         Return mInput
     End Function
 
+    ''' <summary>
+    ''' TxClear drops the bytes still waiting in the output queue. A pseudo-terminal reports none:
+    ''' its flush would drop what the other end has not read yet.
+    ''' </summary>
     Public Sub PurgeBuffer(ByVal Mode As PurgeBuffers)
-        mSerial.DiscardOutBuffer()
+        If mSerial.BytesToWrite > 0 Then mSerial.DiscardOutBuffer()
     End Sub
 
+    ''' <summary>
+    ''' Returns once the bytes have left the output queue (at most a second), so that the next
+    ''' PurgeBuffer does not drop them.
+    ''' </summary>
     Public Sub Write(ByVal Buffer() As Byte)
         mSerial.Write(Buffer, 0, Buffer.Length)
+        For i As Integer = 1 To 1000
+            If mSerial.BytesToWrite = 0 Then Exit For
+            System.Threading.Thread.Sleep(1)
+        Next
     End Sub
 End Class

@@ -21,7 +21,8 @@ Public Class Device
     ''' <summary>What CONFIG_SET sent for command 1 (the records), 2 and 3 (count and entries).</summary>
     Public Config As New Dictionary(Of Byte, Byte())
 
-    Private mLine As Stream
+    ''' <summary>Its end of the line: one stream to read, one to write.</summary>
+    Private mIn, mOut As Stream
 
     Public Sub New(ByVal path As String, ByVal ver As Integer, ByVal devMode As Byte, ByVal devKind As Byte)
         Version = ver
@@ -37,7 +38,8 @@ Public Class Device
         Config(1) = New Byte() {5, 3, 0, 0, 0, 0, 5, 4, 0, 0, 0, 0, 5, 5, 0, 0, 0, 0, 5, 6, 0, 0, 0, 0}
         Config(2) = New Byte() {0}
         Config(3) = New Byte() {0}
-        mLine = New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+        mIn = New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+        mOut = New FileStream(path, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
     End Sub
 
     ''' <summary>Answers frames until the line closes.</summary>
@@ -157,13 +159,14 @@ Public Class Device
                     Send(New Byte() {&H79})
                 Case &H31 ' write memory: address and its XOR, then count - 1, the bytes and their XOR
                     Dim a() As Byte = ReadN(5)
+                    Send(New Byte() {If((a(0) Xor a(1) Xor a(2) Xor a(3)) = a(4), &H79, &H1F)})
                     Dim n As Byte = ReadN(1)(0)
                     Dim d() As Byte = ReadN(n + 1)
                     Dim x As Byte = n
                     For Each v As Byte In d
                         x = x Xor v
                     Next
-                    If ReadN(1)(0) = x And (a(0) Xor a(1) Xor a(2) Xor a(3)) = a(4) Then
+                    If ReadN(1)(0) = x Then
                         d.CopyTo(Flash, a(1) * 65536 + a(2) * 256 + a(3))
                         Send(New Byte() {&H79})
                     Else
@@ -180,7 +183,7 @@ Public Class Device
         Dim buf(n - 1) As Byte
         Dim got As Integer = 0
         While got < n
-            Dim r As Integer = mLine.Read(buf, got, n - got)
+            Dim r As Integer = mIn.Read(buf, got, n - got)
             If r <= 0 Then Throw New EndOfStreamException()
             got += r
         End While
@@ -189,8 +192,8 @@ Public Class Device
 
     Private Sub Send(ByVal data As IEnumerable(Of Byte))
         Dim buf() As Byte = data.ToArray()
-        mLine.Write(buf, 0, buf.Length)
-        mLine.Flush()
+        mOut.Write(buf, 0, buf.Length)
+        mOut.Flush()
     End Sub
 
     ''' <summary>Sends data, its CRC high byte first and 1B.</summary>
