@@ -10,8 +10,11 @@ gcc -shared -fPIC -o stubs/modemlines.so stubs/modemlines.c -ldl
 mkdir -p run
 cd run
 socat pty,link=COM1,raw,echo=0 pty,link=DEVICE,raw,echo=0 &
+LINE=$!
 sleep 1
 mono ../stubs/bin/Debug/net48/Stubs.exe device DEVICE "$@" &
+DEVICE=$!
 mono ../stubs/bin/Debug/net48/Stubs.exe modbus &
+GATEWAY=$!
 LD_PRELOAD="$PWD/../stubs/modemlines.so" MONO_IOMAP=all mono ../src/bin/Debug/net48/EtherCanConfig.exe || true
-kill $(jobs -p) 2>/dev/null || true
+kill $DEVICE $GATEWAY $LINE 2>/dev/null || true

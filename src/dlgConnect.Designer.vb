@@ -58,6 +58,7 @@ Partial Class dlgConnect
         Me.cmbCom.Items.AddRange(New Object() {"COM1", "COM2", "COM3", "COM4", "COM5", "COM6", "COM7", "COM8", "COM9", "COM10", "COM11", "COM12", "COM13", "COM14", "COM15", "COM16"})
         Me.cmbCom.Location = New System.Drawing.Point(90, 42)
         Me.cmbCom.Name = "cmbCom"
+        Me.cmbCom.SelectedIndex = 0
         Me.cmbCom.Size = New System.Drawing.Size(150, 20)
         Me.cmbCom.TabIndex = 1
         '
