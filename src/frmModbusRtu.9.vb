@@ -218,79 +218,30 @@ Partial Public Class frmModbusRtu
         StoreFilter_V3()
     End Sub
 
-    Private Sub netip_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netip.TextChanged
-        If Not SetIP_V3(netip.Text, 0) Then MsgBox("数据格式错误！", 0)
+    ''' <summary>
+    ''' Where each field of the panel starts in mCFG (the mCFG layout of the V3.03 panel).
+    ''' </summary>
+    Private Function Start_V3(ByVal field As Object) As Integer
+        Dim fields() As Object = {netip, netyanma, netwangguan, remoteip0, remoteip1, can0port, remoteport0, can1port, remoteport1, _
+                                  WifiSSID, WifiPass, remoteWifiSSID, remoteWifiPass, softCanBaud2, mode0, remotepro0, WifiKeyType, mode1, remotepro1}
+        Dim starts() As Integer = {0, 4, 8, 36, 50, 34, 40, 48, 54, 12, 64, 84, 121, 33, 42, 43, 45, 56, 57}
+        Return starts(Array.IndexOf(fields, field))
+    End Function
+
+    Private Sub IP_V3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netip.TextChanged, netyanma.TextChanged, netwangguan.TextChanged, remoteip0.TextChanged, remoteip1.TextChanged
+        If Not SetIP_V3(sender.Text, Start_V3(sender)) Then MsgBox("数据格式错误！", 0)
     End Sub
 
-    Private Sub netyanma_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netyanma.TextChanged
-        If Not SetIP_V3(netyanma.Text, 4) Then MsgBox("数据格式错误！", 0)
+    Private Sub Port_V3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles can0port.TextChanged, remoteport0.TextChanged, can1port.TextChanged, remoteport1.TextChanged
+        If Not SetPort_V3(sender.Text, Start_V3(sender)) Then MsgBox("数据格式错误！", 0)
     End Sub
 
-    Private Sub netwangguan_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netwangguan.TextChanged
-        If Not SetIP_V3(netwangguan.Text, 8) Then MsgBox("数据格式错误！", 0)
+    ''' <summary>Each text box's MaxLength is the length of its field.</summary>
+    Private Sub Text_V3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WifiSSID.TextChanged, WifiPass.TextChanged, remoteWifiSSID.TextChanged, remoteWifiPass.TextChanged
+        SetText_V3(sender.Text, Start_V3(sender), sender.MaxLength)
     End Sub
 
-    Private Sub remoteip0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteip0.TextChanged
-        If Not SetIP_V3(remoteip0.Text, 36) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub remoteip1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteip1.TextChanged
-        If Not SetIP_V3(remoteip1.Text, 50) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub can0port_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles can0port.TextChanged
-        If Not SetPort_V3(can0port.Text, 34) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub remoteport0_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteport0.TextChanged
-        If Not SetPort_V3(remoteport0.Text, 40) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub can1port_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles can1port.TextChanged
-        If Not SetPort_V3(can1port.Text, 48) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub remoteport1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteport1.TextChanged
-        If Not SetPort_V3(remoteport1.Text, 54) Then MsgBox("数据格式错误！", 0)
-    End Sub
-
-    Private Sub WifiSSID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WifiSSID.TextChanged
-        SetText_V3(WifiSSID.Text, 12, 20)
-    End Sub
-
-    Private Sub WifiPass_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WifiPass.TextChanged
-        SetText_V3(WifiPass.Text, 64, 20)
-    End Sub
-
-    Private Sub remoteWifiSSID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteWifiSSID.TextChanged
-        SetText_V3(remoteWifiSSID.Text, 84, 37)
-    End Sub
-
-    Private Sub remoteWifiPass_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remoteWifiPass.TextChanged
-        SetText_V3(remoteWifiPass.Text, 121, 20)
-    End Sub
-
-    Private Sub softCanBaud2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles softCanBaud2.SelectedIndexChanged
-        mCFG(33) = softCanBaud2.SelectedIndex
-    End Sub
-
-    Private Sub mode0_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mode0.SelectedIndexChanged
-        mCFG(42) = mode0.SelectedIndex
-    End Sub
-
-    Private Sub remotepro0_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remotepro0.SelectedIndexChanged
-        mCFG(43) = remotepro0.SelectedIndex
-    End Sub
-
-    Private Sub WifiKeyType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WifiKeyType.SelectedIndexChanged
-        mCFG(45) = WifiKeyType.SelectedIndex
-    End Sub
-
-    Private Sub mode1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mode1.SelectedIndexChanged
-        mCFG(56) = mode1.SelectedIndex
-    End Sub
-
-    Private Sub remotepro1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles remotepro1.SelectedIndexChanged
-        mCFG(57) = remotepro1.SelectedIndex
+    Private Sub Combo_V3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles softCanBaud2.SelectedIndexChanged, mode0.SelectedIndexChanged, remotepro0.SelectedIndexChanged, WifiKeyType.SelectedIndexChanged, mode1.SelectedIndexChanged, remotepro1.SelectedIndexChanged
+        mCFG(Start_V3(sender)) = sender.SelectedIndex
     End Sub
 End Class
