@@ -313,7 +313,7 @@ Partial Public Class frmModbusRtu
         End If
         Return 0
     End Function
-    Function ReadCFG() As Boolean
+    Function ReadCFG(Optional ByVal mLen As Integer = RS232_CFG_LEN_VER201) As Boolean
         Dim i As Integer, crc As Integer
         inBufIndex = 0
         crc = CRC16(vRead, 4)
@@ -333,15 +333,15 @@ Partial Public Class frmModbusRtu
         ' A configuration reply is accepted only once ReadOldVer has set HardVer above 200. With
         ' an older or unread version this returns False even if the device answered.
         If HardVer > 200 Then
-            ' The reply must be exactly 31 bytes, with the 26 configuration bytes at positions 2
-            ' to 27.
-            If inBufIndex = 31 Then
+            ' The reply must be exactly mLen + 5 bytes, with the mLen configuration bytes from
+            ' position 2: 31 bytes for the 26 of V3.01.
+            If inBufIndex = mLen + 5 Then
                 If CHKPage(inBuf, inBufIndex) > 0 Then
                     If inBuf(1) = &H13 Then
-                        For i = 0 To 25
+                        For i = 0 To mLen - 1
                             mCFG(i) = inBuf(2 + i)
                         Next
-                        ShowCFG()
+                        If mLen = RS232_CFG_LEN_VER303 Then ShowCFG_V3() Else ShowCFG()
                         Return True
                     End If
                 End If
@@ -468,19 +468,27 @@ Partial Public Class frmModbusRtu
     End Sub
 
     Private Sub btnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWrite.Click
+        WriteCFG()
+    End Sub
+
+    ''' <summary>
+    ''' Sends 01 06, the mLen configuration bytes, CRC, 1B; success only when the 01 16 echo
+    ''' carries the same bytes.
+    ''' </summary>
+    Sub WriteCFG(Optional ByVal mLen As Integer = RS232_CFG_LEN_VER201)
         Dim i As Integer, crc As Integer
 
         vWrite(0) = &H1
         vWrite(1) = &H6
-        For i = 0 To 25
+        For i = 0 To mLen - 1
             vWrite(2 + i) = mCFG(i)
         Next
-        ' The CRC covers bytes 0 to 27 and is stored high byte first. Adding the 0x1B end byte
-        ' makes a 31-byte frame.
-        crc = CRC16(vWrite, 28)
-        vWrite(28) = crc >> 8
-        vWrite(29) = crc And &HFF
-        vWrite(30) = &H1B
+        ' The CRC covers bytes 0 to mLen + 1 and is stored high byte first. Adding the 0x1B end
+        ' byte makes a frame of mLen + 5 bytes, 31 for V3.01.
+        crc = CRC16(vWrite, mLen + 2)
+        vWrite(mLen + 2) = crc >> 8
+        vWrite(mLen + 3) = crc And &HFF
+        vWrite(mLen + 4) = &H1B
         inBufIndex = 0
         moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
         moRS232.Write(vWrite)
@@ -495,12 +503,12 @@ Partial Public Class frmModbusRtu
             ' When HardVer is 200 or below, no reply is accepted and the loop runs out to the
             ' failure message.
             If HardVer > 200 Then
-                If inBufIndex = 31 Then
+                If inBufIndex = mLen + 5 Then
                     If CHKPage(inBuf, inBufIndex) > 0 Then
-                        ' Success needs the 0x16 reply to echo all 26 bytes exactly as sent. Any
+                        ' Success needs the 0x16 reply to echo all mLen bytes exactly as sent. Any
                         ' mismatch reports failure at once.
                         If inBuf(1) = &H16 Then
-                            For crc = 0 To 25
+                            For crc = 0 To mLen - 1
                                 If mCFG(crc) <> inBuf(2 + crc) Then
                                     MsgBox("设置参数失败！", 0)
                                     Return

@@ -6,26 +6,7 @@ Partial Public Class frmModbusRtu
     ''' bytes: the reply to vRead is 01 13, the 240 bytes, the CRC high byte first, 1B.
     ''' </summary>
     Function ReadCFG_V3() As Boolean
-        Dim i As Integer, crc As Integer
-        inBufIndex = 0
-        crc = CRC16(vRead, 4)
-        vRead(4) = crc \ 256
-        vRead(5) = crc Mod 256
-        moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
-        moRS232.Write(vRead)
-        RecWaitTimer = 0
-        For i = 1 To 100
-            System.Threading.Thread.Sleep(10)
-            System.Windows.Forms.Application.DoEvents()
-            RecWaitTimer = RecWaitTimer + 1
-            If RecWaitTimer >= 50 Then Exit For ' 0.5S Time Over
-        Next i
-        If inBufIndex = RS232_CFG_LEN_VER303 + 5 AndAlso CHKPage(inBuf, inBufIndex) > 0 AndAlso inBuf(1) = &H13 Then
-            Array.Copy(inBuf, 2, mCFG, 0, RS232_CFG_LEN_VER303)
-            ShowCFG_V3()
-            Return True
-        End If
-        Return False
+        Return ReadCFG(RS232_CFG_LEN_VER303)
     End Function
 
     ''' <summary>
@@ -157,37 +138,8 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    ''' <summary>
-    ''' Sends 01 06, the 240 bytes, CRC, 1B; success only when the 01 16 echo carries the same bytes.
-    ''' </summary>
     Private Sub btnWrite_V3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWrite_V3.Click
-        Dim i As Integer, crc As Integer
-        vWrite(0) = &H1
-        vWrite(1) = &H6
-        Array.Copy(mCFG, 0, vWrite, 2, RS232_CFG_LEN_VER303)
-        crc = CRC16(vWrite, RS232_CFG_LEN_VER303 + 2)
-        vWrite(RS232_CFG_LEN_VER303 + 2) = crc >> 8
-        vWrite(RS232_CFG_LEN_VER303 + 3) = crc And &HFF
-        vWrite(RS232_CFG_LEN_VER303 + 4) = &H1B
-        SendData(vWrite, 0, RS232_CFG_LEN_VER303 + 5)
-        RecWaitTimer = 0
-        For i = 1 To 500
-            System.Threading.Thread.Sleep(10)
-            System.Windows.Forms.Application.DoEvents()
-            RecWaitTimer = RecWaitTimer + 1
-            If RecWaitTimer >= 100 Then Exit For
-            If inBufIndex = RS232_CFG_LEN_VER303 + 5 AndAlso CHKPage(inBuf, inBufIndex) > 0 AndAlso inBuf(1) = &H16 Then
-                For crc = 0 To RS232_CFG_LEN_VER303 - 1
-                    If mCFG(crc) <> inBuf(2 + crc) Then
-                        MsgBox("设置参数失败！", 0)
-                        Return
-                    End If
-                Next
-                MsgBox("设置参数成功！", 0)
-                Return
-            End If
-        Next i
-        MsgBox("设置参数失败！", 0)
+        WriteCFG(RS232_CFG_LEN_VER303)
     End Sub
 
     ''' <summary>
