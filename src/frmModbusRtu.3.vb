@@ -494,19 +494,20 @@ Partial Public Class frmModbusRtu
 
         i = start
         ' Each entry is eight bytes. First comes a four-byte id stored lowest byte first and
-        ' printed highest first in hex, with upper bytes that myHex renders as "00" left out (23
-        ' 01 00 00 gives "0123"). Then come four single-byte values in decimal.
+        ' printed highest first in hex, with leading upper bytes that myHex renders as "00" left
+        ' out (23 01 00 00 gives "0123", 01 00 FF 18 gives "18FF0001"). Then come four single-byte
+        ' values in decimal.
         For j = 0 To mLen - 1
             tmpstr = myHex(rbuf(i + 3))
             If tmpstr <> "00" Then
                 rstr = rstr + tmpstr
             End If
             tmpstr = myHex(rbuf(i + 2))
-            If tmpstr <> "00" Then
+            If tmpstr <> "00" Or rbuf(i + 3) <> 0 Then
                 rstr = rstr + tmpstr
             End If
             tmpstr = myHex(rbuf(i + 1))
-            If tmpstr <> "00" Then
+            If tmpstr <> "00" Or rbuf(i + 3) <> 0 Or rbuf(i + 2) <> 0 Then
                 rstr = rstr + tmpstr
             End If
             rstr = rstr + myHex(rbuf(i)) + ","

@@ -243,14 +243,14 @@ Partial Public Class frmModbusRtu
 
             For r = 0 To mLen - 1
 
-                ' Upper ID bytes equal to 00 are left out wherever they sit. The lowest byte is
-                ' always printed.
+                ' Upper ID bytes equal to 00 are left out while no byte above them is printed.
+                ' The lowest byte is always printed.
                 sTemp = myHex(rbuf(bStart + 3))
                 If Not sTemp = "00" Then MapValueToStr2 = MapValueToStr2 & sTemp
                 sTemp = myHex(rbuf(bStart + 2))
-                If Not sTemp = "00" Then MapValueToStr2 = MapValueToStr2 & sTemp
+                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Then MapValueToStr2 = MapValueToStr2 & sTemp
                 sTemp = myHex(rbuf(bStart + 1))
-                If Not sTemp = "00" Then MapValueToStr2 = MapValueToStr2 & sTemp
+                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Or rbuf(bStart + 2) <> 0 Then MapValueToStr2 = MapValueToStr2 & sTemp
 
                 MapValueToStr2 = MapValueToStr2 & myHex(rbuf(bStart)) & ","
                 bStart = bStart + 4
@@ -728,13 +728,13 @@ Partial Public Class frmModbusRtu
             For r = 0 To mLen - 1
                 ListViewRec.Items.Add((r + 1).ToString)
                 MapValueToRec = ""
-                ' Upper ID bytes equal to 00 are dropped wherever they sit.
+                ' Upper ID bytes equal to 00 are dropped while no byte above them is printed.
                 sTemp = myHex(rbuf(bStart + 3))
                 If Not sTemp = "00" Then MapValueToRec = MapValueToRec & sTemp
                 sTemp = myHex(rbuf(bStart + 2))
-                If Not sTemp = "00" Then MapValueToRec = MapValueToRec & sTemp
+                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Then MapValueToRec = MapValueToRec & sTemp
                 sTemp = myHex(rbuf(bStart + 1))
-                If Not sTemp = "00" Then MapValueToRec = MapValueToRec & sTemp
+                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Or rbuf(bStart + 2) <> 0 Then MapValueToRec = MapValueToRec & sTemp
                 MapValueToRec = MapValueToRec & myHex(rbuf(bStart))
                 bStart = bStart + 4
                 ListViewRec.Items.Item(r).SubItems.Add(Trim(MapValueToRec))
