@@ -40,18 +40,18 @@ Public Class MapTests
     Sub ReceiveAndTransmitMapsAreSetAndReadBack()
         Using line As New Line(301)
             V301Tests.WithWindow(Sub(f)
-                                     f.txtRecMap.Text = "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4"
+                                     f.txtRecMap.Text = "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4" & vbCrLf & "18FF0001,1,1,1,1"
                                      Ui.Click(f.btnSetRec)
                                      Pause()
                                      f.txtRecMap.Text = ""
                                      Ui.Click(f.btnReadRec)
-                                     Assert.Equal("0123, 1, 0, 5, 8" & vbCrLf & "1A2B, 0, 1, 15, 4", f.txtRecMap.Text)
-                                     f.txtRecMap.Text = "123,1,0,105,8,1,300"
+                                     Assert.Equal("0123, 1, 0, 5, 8" & vbCrLf & "1A2B, 0, 1, 15, 4" & vbCrLf & "18FF0001, 1, 1, 1, 1", f.txtRecMap.Text)
+                                     f.txtRecMap.Text = "123,1,0,105,8,1,300" & vbCrLf & "18FF0001,1,1,101,1,1,1"
                                      Ui.Click(f.btnSetSend)
                                      Pause()
                                      f.txtRecMap.Text = ""
                                      Ui.Click(f.btnReadSend)
-                                     Assert.Equal("0123, 1, 0, 5, 8, 1, 300", f.txtRecMap.Text)
+                                     Assert.Equal("0123, 1, 0, 5, 8, 1, 300" & vbCrLf & "18FF0001, 1, 1, 1, 1, 1, 1", f.txtRecMap.Text)
                                  End Sub)
         End Using
     End Sub
@@ -59,16 +59,16 @@ Public Class MapTests
     <Fact>
     Sub MapFilesAreOpenedAndABadLineIsRefused()
         Using line As New Line(301)
-            File.WriteAllText("rec.txt", "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4")
-            File.WriteAllText("send.txt", "123,1,0,105,8,1,300")
+            File.WriteAllText("rec.txt", "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4" & vbCrLf & "18FF0001,1,1,1,1")
+            File.WriteAllText("send.txt", "123,1,0,105,8,1,300" & vbCrLf & "18FF0001,1,1,101,1,1,1")
             File.WriteAllText("bad.txt", "123,1,0" & vbCrLf & "1A2B,0,1,F,4")
             V301Tests.WithWindow(Sub(f)
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("rec.txt"))
                                      Ui.Click(f.btnOpen1)
-                                     Assert.Equal("0123, 1, 0, 5, 8" & vbCrLf & "1A2B, 0, 1, 15, 4", f.txtRecMap.Text)
+                                     Assert.Equal("0123, 1, 0, 5, 8" & vbCrLf & "1A2B, 0, 1, 15, 4" & vbCrLf & "18FF0001, 1, 1, 1, 1", f.txtRecMap.Text)
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("send.txt"))
                                      Ui.Click(f.btnOpen2)
-                                     Assert.Equal("0123, 1, 0, 5, 8, 1, 300", f.txtRecMap.Text)
+                                     Assert.Equal("0123, 1, 0, 5, 8, 1, 300" & vbCrLf & "18FF0001, 1, 1, 1, 1, 1, 1", f.txtRecMap.Text)
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("bad.txt"))
                                      Ui.Click(f.btnOpen1)
                                  End Sub)
@@ -80,20 +80,22 @@ Public Class MapTests
     Sub UploadFillsTheListsAndDownloadSendsThemBack()
         Using line As New Line(301)
             line.Dev.Config(1) = New Byte() {5, 3, 0, &HC2, 1, 0, 5, 4, 8, 0, 0, 0, 5, 5, 1, 0, 0, 0, 5, 6, &HF4, 1, 0, 0}
-            line.Dev.Config(2) = New Byte() {1, &H23, 1, 0, 0, 1, 0, 5, 8}
-            line.Dev.Config(3) = New Byte() {1, &H23, 1, 0, 0, 1, 0, 5, 8, 1, &H2C, 1}
+            line.Dev.Config(2) = New Byte() {2, &H23, 1, 0, 0, 1, 0, 5, 8, 1, 0, &HFF, &H18, 1, 1, 1, 1}
+            line.Dev.Config(3) = New Byte() {2, &H23, 1, 0, 0, 1, 0, 5, 8, 1, &H2C, 1, 1, 0, &HFF, &H18, 1, 1, 1, 1, 1, 1, 0}
             V301Tests.WithWindow(Sub(f)
                                      Ui.Click(f.btnUpLoad)
                                      Assert.Equal({"115200", "N", "8", "1", "500"}, f.ListViewComm.Items.Cast(Of ListViewItem).Select(Function(r) r.SubItems(1).Text))
                                      Assert.Equal("1,0123,1,0,05,8", Row(f.ListViewRec, 0))
                                      Assert.Equal("1,0123,1,0,105,8,1,300", Row(f.ListViewSend, 0))
+                                     Assert.Equal("2,18FF0001,1,1,01,1", Row(f.ListViewRec, 1))
+                                     Assert.Equal("2,18FF0001,1,1,101,1,1,1", Row(f.ListViewSend, 1))
                                      f.ListViewRec.Items(0).SubItems(5).Text = "9"
                                      f.ListViewSend.Items(0).SubItems(7).Text = "1000"
                                      f.ListViewComm.Items(4).SubItems(1).Text = "250"
                                      Ui.Click(f.btnDownLoad)
                                  End Sub)
             Assert.Equal(9, line.Dev.Config(2)(8))
-            Assert.Equal({&HE8, 3}, line.Dev.Config(3).Skip(10).Select(Function(b) CInt(b)))
+            Assert.Equal({&HE8, 3, 1, 0, &HFF, &H18}, line.Dev.Config(3).Skip(10).Take(6).Select(Function(b) CInt(b)))
             Assert.Equal({&HFA, 0}, line.Dev.Config(1).Skip(20).Take(2).Select(Function(b) CInt(b)))
         End Using
         Assert.Equal({"UpLoad Data Success!", "Download data Success!"}, Ui.Boxes)
