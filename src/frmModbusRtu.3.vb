@@ -168,10 +168,12 @@ Partial Public Class frmModbusRtu
         sendBytes(11) = 0
         sendBytes(12) = 1
         SendData(sendBytes, 0, 13)
+        RecOK = False
         Dim reDate As DateTime
         reDate = Now
-        ' Polls every 9 ms for up to 4000 ms. On timeout it still goes on to parse readBuffer, and
-        ' only the CONFIG_ACK check below turns away a missing reply.
+        ' Polls every 9 ms for up to 4000 ms. RecOK is cleared after the send, so a flag left
+        ' over from an earlier reply cannot end this wait. On timeout it still goes on to parse
+        ' readBuffer, and only the CONFIG_ACK check below turns away a missing reply.
         Do
             Thread.Sleep(9)
             Dim jstimeSpan As TimeSpan = Now - reDate
@@ -228,8 +230,8 @@ Partial Public Class frmModbusRtu
                                     Case 6
                                         ip_index = ip_index + 1
                                         ' Baud arrives lowest byte first. Bytes 20 A1 07 00 give
-                                        ' 0x0007A120 = 500000, which is shown below as the hex
-                                        ' text "7A120".
+                                        ' 0x0007A120 = 500000, which is shown below in decimal,
+                                        ' as the set button reads the box.
                                         baud = CType(readBuffer(ip_index + 3), Long)
                                         baud = baud * 256 + readBuffer(ip_index + 2)
                                         baud = baud * 256 + readBuffer(ip_index + 1)
@@ -248,7 +250,7 @@ Partial Public Class frmModbusRtu
             txtIP.Text = ip_str
             txtMask.Text = mask_str
             txtGateWay.Text = gateway_str
-            txtCanBaud.Text = Hex(baud)
+            txtCanBaud.Text = baud.ToString
 
         End If
     End Sub
@@ -410,6 +412,7 @@ Partial Public Class frmModbusRtu
         sendBytes(11) = 0
         sendBytes(12) = 2
         SendData(sendBytes, 0, 13)
+        RecOK = False
 
         Dim reDate As DateTime
         reDate = Now
@@ -544,6 +547,7 @@ Partial Public Class frmModbusRtu
         sendBytes(11) = 0
         sendBytes(12) = 3
         SendData(sendBytes, 0, 13)
+        RecOK = False
 
         Dim reDate As DateTime
         reDate = Now

@@ -17,11 +17,11 @@ Partial Public Class frmModbusRtu
         Dim sTemp As String
         sTemp = strTemp
         Dim m As String()
-        m = sTemp.Split(vbLf)
+        m = sTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         bTemp = m.Length
 
-        ' More than 32 lines returns 0 without touching mBuf.
-        If m.Length > 32 Then
+        ' Blank lines are left out. No line, or more than 32, returns 0 without touching mBuf.
+        If m.Length > 32 Or m.Length = 0 Then
             Return 0
         End If
 
@@ -30,8 +30,6 @@ Partial Public Class frmModbusRtu
         mBuf(bStart) = CByte(m.Length)
         Try
             For i = 0 To m.Length - 1
-                ' An empty line, including one after a final line break, makes this Substring
-                ' throw, so the whole parse returns 0.
                 If m(i).Substring(m(i).Length - 1) = vbCr Then
                     m(i) = m(i).Substring(0, m(i).Length - 1)
                 End If
@@ -155,10 +153,10 @@ Partial Public Class frmModbusRtu
         Dim sTemp As String
         sTemp = strTemp
         Dim m As String()
-        m = sTemp.Split(vbLf)
+        m = sTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         bTemp = m.Length
 
-        If m.Length > 32 Then
+        If m.Length > 32 Or m.Length = 0 Then
             Return 0
         End If
 
@@ -498,6 +496,9 @@ Partial Public Class frmModbusRtu
         selItems = ListViewComm.SelectedItems
         txtComEdit.Visible = False
         cmbComm.Visible = False
+        ' Rows are shown for editing one at a time: showing several would write each one's value
+        ' into all of them.
+        If selItems.Count <> 1 Then Exit Sub
 
         Dim item As ListViewItem
         For Each item In selItems
@@ -516,10 +517,9 @@ Partial Public Class frmModbusRtu
                 cmbComm.Items.Add("2400")
                 cmbComm.Items.Add("1200")
                 cmbComm.Items.Add("600")
-                ' The second column is taken as a position in the list above, so it must hold a
-                ' number from 0 to 10, and other text throws. Reordering the entries changes which
-                ' rate an index selects.
-                cmbComm.SelectedIndex = CInt(item.SubItems.Item(1).Text)
+                ' The second column holds the rate, which selects its entry in the list above; a
+                ' rate not in the list selects none.
+                cmbComm.SelectedIndex = cmbComm.Items.IndexOf(item.SubItems.Item(1).Text)
             ElseIf item.SubItems.Item(0).Text = "CAN Baudrate" Then
                 cmbComm.Visible = True
                 cmbComm.Items.Clear()
@@ -533,8 +533,8 @@ Partial Public Class frmModbusRtu
                 cmbComm.Items.Add("50")
                 cmbComm.Items.Add("10")
                 cmbComm.Items.Add("5")
-                ' The same rule applies here, with positions 0 to 8.
-                cmbComm.SelectedIndex = CInt(item.SubItems.Item(1).Text)
+                ' The same rule applies here.
+                cmbComm.SelectedIndex = cmbComm.Items.IndexOf(item.SubItems.Item(1).Text)
 
             Else
                 labComName.Text = item.SubItems.Item(0).Text

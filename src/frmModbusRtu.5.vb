@@ -71,15 +71,19 @@ Partial Public Class frmModbusRtu
         Return d
     End Function
     Private Sub ListViewSend_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewSend.SelectedIndexChanged
+        ' Rows are shown for editing one at a time: each control set here writes its value into
+        ' every selected row, so showing several would overwrite them with one another.
+        If ListViewSend.SelectedItems.Count <> 1 Then Exit Sub
         For Each p As ListViewItem In ListViewSend.SelectedItems
             labSendGroup.Text = p.SubItems(0).Text
             txtSendID.Text = p.SubItems(1).Text
-            ' A stored value of 0 or 1 selects combo index 1; 2 or more selects index 0.
-            cmbSendFormat.SelectedIndex = IIf(Val(p.SubItems(2).Text) < 2, 1, 0)
-            cmbSendType.SelectedIndex = IIf(Val(p.SubItems(3).Text) < 2, 1, 0)
+            ' The combos store their index, so a stored value of 0 selects index 0 and 1 or more
+            ' selects index 1.
+            cmbSendFormat.SelectedIndex = IIf(Val(p.SubItems(2).Text) < 1, 0, 1)
+            cmbSendType.SelectedIndex = IIf(Val(p.SubItems(3).Text) < 1, 0, 1)
             txtSendAddr.Text = p.SubItems(4).Text
             txtSendLen.Text = p.SubItems(5).Text
-            cmbSendTrace.SelectedIndex = IIf(Val(p.SubItems(6).Text) < 2, 1, 0)
+            cmbSendTrace.SelectedIndex = IIf(Val(p.SubItems(6).Text) < 1, 0, 1)
             txtSendTimer.Text = p.SubItems(7).Text
         Next p
 
@@ -87,12 +91,12 @@ Partial Public Class frmModbusRtu
 
 
     Private Sub ListViewRec_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListViewRec.SelectedIndexChanged
-
+        If ListViewRec.SelectedItems.Count <> 1 Then Exit Sub
         For Each p As ListViewItem In ListViewRec.SelectedItems
             labRecGroup.Text = p.SubItems(0).Text
             txtRecID.Text = p.SubItems(1).Text
-            cmbRecFormat.SelectedIndex = IIf(Val(p.SubItems(2).Text) < 2, 1, 0)
-            cmbRecType.SelectedIndex = IIf(Val(p.SubItems(3).Text) < 2, 1, 0)
+            cmbRecFormat.SelectedIndex = IIf(Val(p.SubItems(2).Text) < 1, 0, 1)
+            cmbRecType.SelectedIndex = IIf(Val(p.SubItems(3).Text) < 1, 0, 1)
             txtRecAddr.Text = p.SubItems(4).Text
             txtRecLen.Text = p.SubItems(5).Text
         Next p

@@ -95,19 +95,18 @@ Partial Public Class frmModbusRtu
     End Sub
 
     Private Sub cmbComm_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbComm.SelectedIndexChanged
-        Dim i, j As Integer
         Dim ori As String
         For Each itm As ListViewItem In ListViewComm.SelectedItems
-            ' Baud rows store the combo index as text, so the list position is stored rather than
-            ' the rate. Other rows take the edit box text.
+            ' Baud rows store the rate picked in the combo, as upload and download read them.
+            ' Other rows take the edit box text.
             If itm.SubItems(0).Text = "RS233/485 Baud" Then
-                i = cmbComm.SelectedIndex.ToString
-                itm.SubItems(1).Text = cmbComm.SelectedIndex.ToString
-                If i <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
+                ori = itm.SubItems(1).Text
+                itm.SubItems(1).Text = cmbComm.Text
+                If ori <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
             ElseIf itm.SubItems(0).Text = "CAN Baudrate" Then
-                j = cmbComm.SelectedIndex.ToString
-                itm.SubItems(1).Text = cmbComm.SelectedIndex.ToString
-                If j <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
+                ori = itm.SubItems(1).Text
+                itm.SubItems(1).Text = cmbComm.Text
+                If ori <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
             Else
                 ori = itm.SubItems(1).Text
                 itm.SubItems(1).Text = txtComEdit.Text

@@ -20,6 +20,8 @@ Public Class Device
     Public Flash(65535) As Byte
     ''' <summary>What CONFIG_SET sent for command 1 (the records), 2 and 3 (count and entries).</summary>
     Public Config As New Dictionary(Of Byte, Byte())
+    ''' <summary>How long, in ms, the device takes before each answer.</summary>
+    Public Delay As Integer
 
     ''' <summary>Its end of the line: one stream to read, one to write.</summary>
     Private mIn, mOut As Stream
@@ -192,6 +194,7 @@ Public Class Device
 
     Private Sub Send(ByVal data As IEnumerable(Of Byte))
         Dim buf() As Byte = data.ToArray()
+        Threading.Thread.Sleep(Delay)
         mOut.Write(buf, 0, buf.Length)
         mOut.Flush()
     End Sub

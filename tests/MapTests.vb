@@ -31,7 +31,7 @@ Public Class MapTests
                                      Pause()
                                      f.txtIP.Text = ""
                                      Ui.Click(f.btnConnect2)
-                                     Assert.Equal({" 192. 168. 1. 20", " 255. 255. 255. 0", "7A120"}, {f.txtIP.Text, f.txtMask.Text, f.txtCanBaud.Text})
+                                     Assert.Equal({" 192. 168. 1. 20", " 255. 255. 255. 0", "500000"}, {f.txtIP.Text, f.txtMask.Text, f.txtCanBaud.Text})
                                  End Sub)
         End Using
     End Sub
@@ -59,8 +59,8 @@ Public Class MapTests
     <Fact>
     Sub MapFilesAreOpenedAndABadLineIsRefused()
         Using line As New Line(301)
-            File.WriteAllText("rec.txt", "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4" & vbCrLf & "18FF0001,1,1,1,1")
-            File.WriteAllText("send.txt", "123,1,0,105,8,1,300" & vbCrLf & "18FF0001,1,1,101,1,1,1")
+            File.WriteAllText("rec.txt", "123,1,0,5,8" & vbCrLf & "1A2B,0,1,F,4" & vbCrLf & "18FF0001,1,1,1,1" & vbCrLf)
+            File.WriteAllText("send.txt", "123,1,0,105,8,1,300" & vbCrLf & vbCrLf & "18FF0001,1,1,101,1,1,1")
             File.WriteAllText("bad.txt", "123,1,0" & vbCrLf & "1A2B,0,1,F,4")
             V301Tests.WithWindow(Sub(f)
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("rec.txt"))
@@ -89,9 +89,16 @@ Public Class MapTests
                                      Assert.Equal("1,0123,1,0,105,8,1,300", Row(f.ListViewSend, 0))
                                      Assert.Equal("2,18FF0001,1,1,01,1", Row(f.ListViewRec, 1))
                                      Assert.Equal("2,18FF0001,1,1,101,1,1,1", Row(f.ListViewSend, 1))
+                                     f.txtRecMap.Text = ""
+                                     line.Dev.Delay = 100
+                                     Ui.Click(f.btnReadRec)
+                                     line.Dev.Delay = 0
+                                     Assert.Equal("0123, 1, 0, 5, 8" & vbCrLf & "18FF0001, 1, 1, 1, 1", f.txtRecMap.Text)
                                      f.ListViewRec.Items(0).SubItems(5).Text = "9"
                                      f.ListViewSend.Items(0).SubItems(7).Text = "1000"
-                                     f.ListViewComm.Items(4).SubItems(1).Text = "250"
+                                     SelectRow(f.ListViewComm, 4)
+                                     Assert.Equal("500", f.cmbComm.Text)
+                                     f.cmbComm.SelectedIndex = 2
                                      Ui.Click(f.btnDownLoad)
                                  End Sub)
             Assert.Equal(9, line.Dev.Config(2)(8))
@@ -108,8 +115,10 @@ Public Class MapTests
                                      Ui.Click(f.Button1)
                                      Ui.Click(f.Button1)
                                      Ui.Click(f.btnSendAdd)
+                                     Ui.Click(f.btnSendAdd)
                                      SelectRow(f.ListViewRec, 1)
                                      Assert.Equal("2", f.labRecGroup.Text)
+                                     Assert.Equal("2,0,0,0,0,0", Row(f.ListViewRec, 1))
                                      f.txtRecID.Text = "7FF"
                                      f.cmbRecFormat.SelectedIndex = 0
                                      f.cmbRecType.SelectedIndex = 1
@@ -118,6 +127,7 @@ Public Class MapTests
                                      Assert.Equal("2,7FF,0,1,3,8", Row(f.ListViewRec, 1))
                                      SelectRow(f.ListViewSend, 0)
                                      Assert.Equal("100", f.txtSendAddr.Text)
+                                     Assert.Equal("1,0,0,0,100,0,0,0", Row(f.ListViewSend, 0))
                                      f.txtSendID.Text = "18"
                                      f.cmbSendFormat.SelectedIndex = 0
                                      f.cmbSendType.SelectedIndex = 0
@@ -126,6 +136,8 @@ Public Class MapTests
                                      f.cmbSendTrace.SelectedIndex = 0
                                      f.txtSendTimer.Text = "500"
                                      Assert.Equal("1,18,0,0,101,4,0,500", Row(f.ListViewSend, 0))
+                                     f.ListViewSend.Items(1).Selected = True
+                                     Assert.Equal({"1,18,0,0,101,4,0,500", "2,0,0,0,100,0,0,0"}, {Row(f.ListViewSend, 0), Row(f.ListViewSend, 1)})
                                      f.newListViewComm()
                                      SelectRow(f.ListViewComm, 2)
                                      Assert.Equal("ByteSize", f.labComName.Text)
@@ -136,7 +148,7 @@ Public Class MapTests
                                      SelectRow(f.ListViewSend, 0)
                                      Ui.Click(f.btnSendDelete)
                                      Assert.Equal("2,7FF,0,1,3,8", Row(f.ListViewRec, 0))
-                                     Assert.Equal(0, f.ListViewSend.Items.Count)
+                                     Assert.Equal("2,0,0,0,100,0,0,0", Row(f.ListViewSend, 0))
                                  End Sub)
         End Using
     End Sub
