@@ -95,14 +95,13 @@ Partial Public Class frmModbusRtu
         OpenFileDialog1.FilterIndex = 2
         OpenFileDialog1.RestoreDirectory = True
         OpenFileDialog1.FileName = ""
-        Dim length As Int16
+        Dim length As Integer
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             Dim ReadPath As String = OpenFileDialog1.FileName
-            Dim fs As System.IO.FileStream
-            fs = System.IO.File.OpenRead(ReadPath)
-            length = fs.Length
-            Dim rdlen As Int16 = fs.Read(buf, 0, length)
-            fs.Close()
+            Using fs As System.IO.FileStream = System.IO.File.OpenRead(ReadPath)
+                length = fs.Length
+                Dim rdlen As Integer = fs.Read(buf, 0, length)
+            End Using
         Else
             Return False
         End If

@@ -125,7 +125,7 @@ Partial Public Class frmModbusRtu
     Public Function downStm32App() As Boolean
         Dim buf(1024 * 40) As Byte
         Dim retval, iTimeoutCnter1, i As Integer
-        Dim Length, readLength As Int16
+        Dim Length, readLength As Integer
         Dim len1 As Long
         Dim sndBUF() As Byte
         Dim filename As String
@@ -137,10 +137,10 @@ Partial Public Class frmModbusRtu
         OpenFileDialog1.FileName = ""
         If (OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             filename = OpenFileDialog1.FileName
-            Dim fs As FileStream = File.OpenRead(filename)
-            Length = fs.Length
-            readLength = fs.Read(buf, 0, Length)
-            fs.Close()
+            Using fs As FileStream = File.OpenRead(filename)
+                Length = fs.Length
+                readLength = fs.Read(buf, 0, Length)
+            End Using
         Else
             Return (False)
         End If
@@ -170,7 +170,7 @@ Partial Public Class frmModbusRtu
                 VB.MsgBox("down Device app over time1!")
                 Return (False)
             End If
-            If (inBufIndex >= 8) Then
+            If (inBufIndex >= 13) Then
                 If ((inBuf(0) = RS232_CFG_LEN_VER201) And (inBuf(1) = 1I)) Then
                     For iTimeoutCnter1 = 0 To 10
                         ' The eleven bytes after the header are taken as characters and appended
@@ -293,6 +293,7 @@ Partial Public Class frmModbusRtu
         ReDim sndBUF(8 - 1)
         sndBUF(0) = RS232_CFG_LEN_VER201 'CFG_LEN_VER201
         sndBUF(1) = 4I
+        len1 = Length
         sndBUF(2) = len1 Mod 256
         len1 = len1 \ 256
         sndBUF(3) = len1 Mod 256
@@ -500,7 +501,7 @@ Partial Public Class frmModbusRtu
         SendBinData(m_TXBUFFER, 2, 1)
 
         Labstate.Text = "Earse flash ok"
-        t1 = Now.Millisecond
+        t1 = Environment.TickCount
         Labstate.Text = "Writing"
 
         ' BAnk + 1 banks cover Binfile indexes 0 to BINLEN exactly.
@@ -568,7 +569,7 @@ Partial Public Class frmModbusRtu
             SendBinData(m_TXBUFFER, 5, 1)
         End If
         Progresswrite.Value = Progresswrite.Maximum
-        t2 = Now.Millisecond
+        t2 = Environment.TickCount
         Labstate.Text = "Total time: " & t2 - t1 & " mS"
         Labstate.BackColor = Color.Green
     End Sub

@@ -116,8 +116,8 @@ Public Class Device
                         f.AddRange(ReadN(61))
                         Stm32App.Write(f.ToArray(), 3, f(2))
                         Send(f)
-                    Case 4
-                        Send(f)
+                    Case 4 ' write: answered when it names the length of the image received
+                        If f(2) + f(3) * 256 + f(4) * 65536 = Stm32App.Length Then Send(f)
                 End Select
             Case &H43 ' CONFIG_GET / CONFIG_SET
                 f.AddRange(ReadN(12))

@@ -13,7 +13,7 @@ Public Class FirmwareTests
     <Fact>
     Sub DownloadsTheApplicationToADeviceInItsLoader()
         Using line As New Line(301, mode:=1)
-            Dim data() As Byte = Image(300, "app.bin")
+            Dim data() As Byte = Image(32800, "app.bin")
             V301Tests.WithWindow(Sub(f)
                                      Assert.True(f.PanelFirst.Visible And f.btnDownApp.Enabled)
                                      Ui.Click(f.btnDownApp)
@@ -22,7 +22,7 @@ Public Class FirmwareTests
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("app.bin"))
                                      Ui.Click(f.btnOpenFile)
                                      Assert.Equal("100%", f.labProcess.Text)
-                                 End Sub)
+                                 End Sub, 60)
             Assert.Equal(data, line.Dev.App.ToArray())
         End Using
         Assert.Equal({"down app success"}, Ui.Boxes)
@@ -53,12 +53,12 @@ Public Class FirmwareTests
     <Fact>
     Sub DownloadsTheSTM32Application()
         Using line As New Line(301)
-            Dim data() As Byte = Image(150, "stm.bin")
+            Dim data() As Byte = Image(32800, "stm.bin")
             V301Tests.WithWindow(Sub(f)
                                      Ui.Pick(f.OpenFileDialog1, Path.GetFullPath("stm.bin"))
                                      Ui.Click(f.Button2)
                                      Assert.Equal(100, f.ProgressBar1.Value)
-                                 End Sub)
+                                 End Sub, 90)
             Assert.Equal(data, line.Dev.Stm32App.ToArray())
         End Using
         Assert.Equal({"GC123456789GC123456789"}, Ui.Boxes)

@@ -2,14 +2,14 @@
 Public Class V301Tests
 
     ''' <summary>Opens the window on the line, runs body and closes it.</summary>
-    Friend Shared Sub WithWindow(ByVal body As Action(Of frmModbusRtu))
+    Friend Shared Sub WithWindow(ByVal body As Action(Of frmModbusRtu), Optional ByVal seconds As Integer = 30)
         Ui.Run(Sub()
                    Dim f As New frmModbusRtu
                    f.Show()
                    Ui.Boxes.Clear()
                    body(f)
                    f.Close()
-               End Sub)
+               End Sub, seconds)
     End Sub
 
     <Fact>
