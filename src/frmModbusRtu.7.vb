@@ -24,8 +24,9 @@ Partial Public Class frmModbusRtu
 
         j = 0
 
-        For i = 0 To len - 1
-            ' More than four tokens run on past index 13 into the filter mode and enable bytes.
+        ' At most the last four tokens are taken, so none runs on past index 13 into the filter
+        ' mode and enable bytes.
+        For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 mCFG(10 + i) = HexToDec(HexArray(len - 1 - i))
                 j += 1
@@ -56,7 +57,7 @@ Partial Public Class frmModbusRtu
 
         j = 0
 
-        For i = 0 To len - 1
+        For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 ' Same reversed order as the send ID: the last token lands at mCFG(16).
                 mCFG(16 + i) = HexToDec(HexArray(len - 1 - i))
@@ -81,7 +82,7 @@ Partial Public Class frmModbusRtu
 
         j = 0
 
-        For i = 0 To len - 1
+        For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 ' The last token lands at mCFG(20); the ID field starts right after the four mask
                 ' bytes.

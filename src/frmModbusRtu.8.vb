@@ -5,7 +5,8 @@ Partial Public Class frmModbusRtu
 
     ''' <summary>
     ''' mCFG must already be allocated with at least 64 bytes, since byte 63 receives the selected
-    ''' DHCP index. Index 1 hides the static IP, gateway and mask boxes.
+    ''' DHCP index. Index 1 hides the static IP, gateway and mask boxes; another index shows the
+    ''' IP box again, while the gateway and mask boxes stay hidden as the Designer has them.
     ''' </summary>
     Private Sub dhcpc_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dhcpc.SelectedIndexChanged
 
@@ -14,6 +15,8 @@ Partial Public Class frmModbusRtu
             netip.Visible = False
             netwangguan.Visible = False
             netyanma.Visible = False
+        Else
+            netip.Visible = True
         End If
 
     End Sub

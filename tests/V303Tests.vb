@@ -26,6 +26,9 @@ Public Class V303Tests
                                      f.remoteport1.Text = "502"
                                      f.remoteWifiSSID.Text = "upstream"
                                      f.mode1.SelectedIndex = 1
+                                     f.netmode.SelectedIndex = 0
+                                     f.netmode.SelectedIndex = 3
+                                     Assert.True(f.netip.Visible)
                                      f.cmbFilterMode_V3.SelectedIndex = 0
                                      f.txtStartID_V3.Text = "1ff"
                                      f.txtStopID_V3.Text = "2FF"
