@@ -80,6 +80,7 @@ Public Class ModbusTcp
         runThread = New Thread(AddressOf Run_Thread)
         runThread.IsBackground = True
         runThread.Start()
+        Return True
     End Function
 
     ''' <summary>
@@ -177,7 +178,7 @@ Public Class ModbusTcp
     ''' in flight. Replies are matched by function code alone, and the transaction ID is always 0.
     ''' </summary>
     Private Sub ReadModbus()
-        Dim sendBuf(255) As Byte
+        Dim sendBuf(260) As Byte
         Dim t As TimeSpan
         Dim dt As DateTime
         Dim i, j As Integer
@@ -236,7 +237,7 @@ Public Class ModbusTcp
             ' The FC 33 request has a byte count at byte 8, followed by one address per entry,
             ' high byte first. The MBAP length is that count plus 3 (unit, FC, count). With 4
             ' addresses, byte 8 is 8, the length is 11, and 17 bytes are sent. The length must fit
-            ' in a byte, so an entry can hold at most 126 addresses.
+            ' in a byte, so an entry can hold at most 126 addresses, which sendBuf holds.
             sendBuf(7) = 33
             sendBuf(8) = mapTable33(j).len * 2
             sendBuf(5) = sendBuf(8) + 3
@@ -280,7 +281,7 @@ Public Class ModbusTcp
     Private Sub WriteModbus()
         Dim sendBuf() As Byte
         Dim mDev As Integer = 0
-        ' A merged run can hold at most 51 values.
+        ' A merged run can hold at most 51 values; a longer one goes out in runs of 51.
         Dim mValue(50) As Integer
         Dim cnt As Integer = 0
         Dim i As Integer
@@ -302,7 +303,7 @@ Public Class ModbusTcp
                     End If
                     If A < b1 Then
                         t2 = Split(StrArr(A + 1), ",")
-                        If Val(t2(0)) = Val(t1(0)) + 1 Then
+                        If Val(t2(0)) = Val(t1(0)) + 1 And cnt < 50 Then
                             cnt = cnt + 1
                             mValue(cnt) = Val(t2(1))
                         Else
@@ -503,7 +504,11 @@ Public Class ModbusTcp
                     Else
 
                     End If
-                    InputValue = InputValue + recBuf
+                    ' The window takes and clears InputValue under the same lock, so no value is
+                    ' lost or shown twice.
+                    SyncLock Me
+                        InputValue = InputValue + recBuf
+                    End SyncLock
                     recOK = True
                 ElseIf fc = 33 Then
                     If mapLen33 = readBuffer(8) \ 2 Then
@@ -513,20 +518,25 @@ Public Class ModbusTcp
                     Else
 
                     End If
-                    InputValue = InputValue + recBuf
+                    SyncLock Me
+                        InputValue = InputValue + recBuf
+                    End SyncLock
                     recOK = True
                 ElseIf fc = 6 Then
                     recOutOK = True
+                    ' An exception reply answers its request too, so it ends that request's wait.
                 ElseIf fc = &H86 Then
-                    recOK = False
+                    recOutOK = True
                 ElseIf fc = &H83 Then
-                    recOK = False
+                    recOK = True
                 ElseIf fc = 16 Then
                     rec16OutOK = True
                 ElseIf fc = &H90 Then
-                    rec16OutOK = False
+                    rec16OutOK = True
                 ElseIf fc = &H84 Then
-                    recOK = False
+                    recOK = True
+                ElseIf fc = &HA1 Then
+                    recOK = True
                 Else
                     recOK = False
                 End If
@@ -563,10 +573,10 @@ Public Class ModbusTcp
     End Function
 
     ''' <summary>
-    ''' Closes only the socket. The polling thread keeps looping and will reconnect after its 2 s
-    ''' wait.
+    ''' Stops the polling thread, so that it does not connect again, and closes the socket.
     ''' </summary>
     Public Sub Close()
+        runThread.Abort()
         client.Client.Close()
     End Sub
 End Class

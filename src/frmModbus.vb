@@ -38,10 +38,12 @@ Public Class frmModbus
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        If mModbus.InputValue <> "" Then
-            txtValue.AppendText(mModbus.InputValue)
-            mModbus.InputValue = ""
-        End If
+        SyncLock mModbus
+            If mModbus.InputValue <> "" Then
+                txtValue.AppendText(mModbus.InputValue)
+                mModbus.InputValue = ""
+            End If
+        End SyncLock
         labFault.Text = mModbus.mFault
     End Sub
 

@@ -4,7 +4,8 @@ Imports System.Net.Sockets
 ''' <summary>
 ''' Stand-in for the Modbus/TCP-CAN gateway, a device that can't be had here: a Modbus TCP server
 ''' on 127.0.0.1 holding 65536 registers. It answers FC 3 and 4 (read), 6 and 16 (write) and 33
-''' (read the listed addresses) from them, and any other function with exception 1.
+''' (read the listed addresses) from them, a read past the last register with exception 2, and
+''' any other function with exception 1.
 ''' </summary>
 Public Class ModbusServer
     Public Registers(65535) As UShort
@@ -60,6 +61,7 @@ Public Class ModbusServer
         Functions.Add(p(0))
         Select Case p(0)
             Case 3, 4
+                If addr + p(3) * 256 + p(4) > Registers.Length Then Return New Byte() {p(0) Or &H80, 2}
                 addrs.AddRange(Enumerable.Range(addr, p(3) * 256 + p(4)))
             Case 33
                 For i As Integer = 0 To p(1) \ 2 - 1

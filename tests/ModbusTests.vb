@@ -2,8 +2,7 @@
 Public Class ModbusTests
 
     ''' <summary>
-    ''' The gateway stand-in on 127.0.0.1 port 502, one for all tests: the polling threads of closed
-    ''' windows go on connecting to it.
+    ''' The gateway stand-in on 127.0.0.1 port 502, one for all tests.
     ''' </summary>
     Private Shared ReadOnly Server As Stubs.ModbusServer = Started()
 
@@ -38,24 +37,29 @@ Public Class ModbusTests
         Server.Registers(200) = 9
         Dim shown As String = ""
         WithWindow(Sub(f)
-                       f.txtMap.Text = "3,100,2" & vbCrLf & "33,200,1"
+                       f.txtMap.Text = "3,65530,10" & vbCrLf & "3,100,2" & vbCrLf & "33,200,126"
                        Ui.Click(f.btnSetMap)
-                       WaitFor(Function() f.txtValue.Text.Contains("200,9;"))
+                       WaitFor(Function() f.txtValue.Text.Contains("325,0;"))
                        shown = f.txtValue.Text
                    End Sub)
         Assert.StartsWith("100,7;101,300;200,9;", shown)
+        Assert.Contains("325,0;", shown)
+        Dim requests As Integer = Server.Functions.Count
+        Threading.Thread.Sleep(3000)
+        Assert.Equal(requests, Server.Functions.Count)
     End Sub
 
     <Fact>
     Sub WritesConsecutiveAddressesAsOneFC16AndALoneOneAsFC6()
         WithWindow(Sub(f)
-                       f.txtSend.Text = "10,1;11,2;12,3;20,5;"
+                       f.txtSend.Text = "10,1;11,2;12,3;20,5;" & String.Concat(Enumerable.Range(1000, 60).Select(Function(a) a & "," & a & ";"))
                        Ui.Click(f.btnSend)
-                       WaitFor(Function() Server.Registers(20) = 5)
+                       WaitFor(Function() Server.Registers(1059) = 1059)
                    End Sub)
         Assert.Equal({1US, 2US, 3US}, Server.Registers.Skip(10).Take(3))
         Assert.Equal(5US, Server.Registers(20))
-        Assert.Equal({16, 6}, Server.Functions.Where(Function(b) b = 6 Or b = 16).Select(Function(b) CInt(b)))
+        Assert.Equal(Enumerable.Range(1000, 60).Select(Function(a) CUShort(a)), Server.Registers.Skip(1000).Take(60))
+        Assert.Equal({16, 6, 16, 16}, Server.Functions.Where(Function(b) b = 6 Or b = 16).Select(Function(b) CInt(b)))
     End Sub
 
     <Fact>
