@@ -100,11 +100,7 @@ Partial Public Class frmModbusRtu
         For Each itm As ListViewItem In ListViewComm.SelectedItems
             ' Baud rows store the rate picked in the combo, as upload and download read them.
             ' Other rows take the edit box text.
-            If itm.SubItems(0).Text = "RS233/485 Baud" Then
-                ori = itm.SubItems(1).Text
-                itm.SubItems(1).Text = cmbComm.Text
-                If ori <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
-            ElseIf itm.SubItems(0).Text = "CAN Baudrate" Then
+            If itm.SubItems(0).Text = "RS233/485 Baud" Or itm.SubItems(0).Text = "CAN Baudrate" Then
                 ori = itm.SubItems(1).Text
                 itm.SubItems(1).Text = cmbComm.Text
                 If ori <> itm.SubItems(1).Text Then itm.BackColor = UpdateColor
