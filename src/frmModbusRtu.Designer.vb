@@ -961,7 +961,7 @@ Partial Class frmModbusRtu
         'TimerConnect
         '
         Me.TimerConnect.Enabled = True
-        Me.TimerConnect.Interval = READ_BUFFER_SIZE
+        Me.TimerConnect.Interval = 1000
         '
         'TimerState
         '

@@ -116,7 +116,7 @@ Partial Public Class frmModbusRtu
         moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
         moRS232.Write(NewBin)
         RecWaitTimer = 0
-        For i As Integer = 1 To READ_BUFFER_SIZE
+        For i As Integer = 1 To 1000
             System.Threading.Thread.Sleep(1)
             ' DoEvents keeps the form responsive while the thread waits for the reply.
             System.Windows.Forms.Application.DoEvents()
@@ -161,7 +161,7 @@ Partial Public Class frmModbusRtu
             moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
             moRS232.Write(NewBin)
             RecWaitTimer = 0
-            For j As Integer = 1 To READ_BUFFER_SIZE
+            For j As Integer = 1 To 1000
                 System.Threading.Thread.Sleep(1)
                 System.Windows.Forms.Application.DoEvents()
                 RecWaitTimer = RecWaitTimer + 1
@@ -195,7 +195,7 @@ Partial Public Class frmModbusRtu
             labProcess.Text = ProgressBar1.Value.ToString() + "%"
 
         Next i
-        System.Threading.Thread.Sleep(READ_BUFFER_SIZE)
+        System.Threading.Thread.Sleep(1000)
         System.Windows.Forms.Application.DoEvents()
 
         ReDim NewBin(9)
@@ -208,7 +208,7 @@ Partial Public Class frmModbusRtu
         moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
         moRS232.Write(NewBin)
         RecWaitTimer = 0
-        For i As Integer = 1 To READ_BUFFER_SIZE
+        For i As Integer = 1 To 1000
             System.Threading.Thread.Sleep(1)
             System.Windows.Forms.Application.DoEvents()
             RecWaitTimer = RecWaitTimer + 1
@@ -248,7 +248,7 @@ Partial Public Class frmModbusRtu
         moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
         moRS232.Write(buf)
         RecWaitTimer = 0
-        For i As Integer = 1 To READ_BUFFER_SIZE
+        For i As Integer = 1 To 1000
             ' At 5 ms per pass, the 500-pass limit is about 2.5 seconds.
             System.Threading.Thread.Sleep(5)
             System.Windows.Forms.Application.DoEvents()
@@ -426,7 +426,7 @@ Partial Public Class frmModbusRtu
         mCFG(9) = 1
         mCFG(10) = 1
         mCFG(11) = 0
-        mCFG(FILTERNUM) = 0
+        mCFG(12) = 0
         mCFG(13) = 0
         mCFG(14) = 1
         mCFG(15) = 0

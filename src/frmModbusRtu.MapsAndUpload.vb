@@ -306,7 +306,7 @@ Partial Public Class frmModbusRtu
         ReadBuf(9) = 0
         ReadBuf(10) = 0
         ReadBuf(11) = 0
-        ReadBuf(FILTERNUM) = 0
+        ReadBuf(12) = 0
         ' This is reset so the 13-byte reply check below only counts data that arrives after this
         ' request.
         inBufIndex = 0
@@ -314,8 +314,8 @@ Partial Public Class frmModbusRtu
         moRS232.Write(ReadBuf) 'Sends data already in buffer to comm port
         RecWaitTimer = 0
         ' RecWaitTimer reaches 500 first, so the loop stops after 500 passes of at least 1 ms
-        ' each. READ_BUFFER_SIZE is never reached.
-        For t = 1 To READ_BUFFER_SIZE
+        ' each. 1000 is never reached.
+        For t = 1 To 1000
             Threading.Thread.Sleep(1)
             ' DoEvents lets the form handle other events while waiting, including further clicks
             ' on this form.
@@ -352,12 +352,12 @@ Partial Public Class frmModbusRtu
         ReadBuf(9) = 0
         ReadBuf(10) = 0
         ReadBuf(11) = 0
-        ReadBuf(FILTERNUM) = 0
+        ReadBuf(12) = 0
         inBufIndex = 0
         moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
         moRS232.Write(ReadBuf) 'Sends data already in buffer to comm port
         RecWaitTimer = 0
-        For t = 1 To READ_BUFFER_SIZE
+        For t = 1 To 1000
             Threading.Thread.Sleep(1)
             Application.DoEvents()
             RecWaitTimer += 1
@@ -560,7 +560,7 @@ Partial Public Class frmModbusRtu
         SendBuf(11) = 0
         ' Byte 12 selects the block: 1 fills the communication list, 2 the receive table, 3 the
         ' transmit table, as doWithUpload handles them.
-        SendBuf(FILTERNUM) = com
+        SendBuf(12) = com
         ' Only the first 13 of the 101 bytes are sent.
         SendData(SendBuf, 0, 13)
         RecOK = False
@@ -632,7 +632,7 @@ Partial Public Class frmModbusRtu
         Dim loopTime As Integer
         If ID = "CONFIG_ACK" Then
             ' Byte 12 echoes the block number requested.
-            Select Case readBuffer(FILTERNUM)
+            Select Case readBuffer(12)
                 Case 1
                     newListViewComm()
                     k = 13

@@ -101,13 +101,13 @@ Partial Public Class frmModbusRtu
             moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
             moRS232.Write(vOpen)
             RecWaitTimer = 0
-            ' Waits at most READ_BUFFER_SIZE passes of about 1 ms each. The receive thread zeroes
+            ' Waits at most 1000 passes of about 1 ms each. The receive thread zeroes
             ' RecWaitTimer on every chunk, but the For bound still caps the wait.
-            For i = 1 To READ_BUFFER_SIZE
+            For i = 1 To 1000
                 Thread.Sleep(1)
                 Application.DoEvents()
                 RecWaitTimer = RecWaitTimer + 1
-                If RecWaitTimer >= READ_BUFFER_SIZE Then
+                If RecWaitTimer >= 1000 Then
                     Exit For
                 End If
                 ' A reply counts only once 16 bytes are in and it starts 0A 04. The serial number

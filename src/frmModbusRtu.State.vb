@@ -7,7 +7,7 @@ Partial Public Class frmModbusRtu
 
     Private mPort As Short = 22080
 
-    Private readBuffer(1000) As Byte '用于文件操作临时暂存
+    Private readBuffer(READ_BUFFER_SIZE) As Byte '用于文件操作临时暂存
 
     Private RecOK As Boolean = False
     Private isConnect As Boolean = False
@@ -16,7 +16,7 @@ Partial Public Class frmModbusRtu
 
     Private moRS232 As Rs232 = New Rs232() 'RS232串口通讯控件
 
-    Private inBuf(1000) As Byte '串口接收缓冲区,最大1000字节的缓冲区
+    Private inBuf(READ_BUFFER_SIZE) As Byte '串口接收缓冲区,最大1000字节的缓冲区
     ''' <summary>
     ''' The next received byte goes at this index; inBuf(1000) holds 1001 bytes, indexes 0 to 1000.
     ''' </summary>

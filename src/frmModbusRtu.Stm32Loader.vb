@@ -113,7 +113,7 @@ Partial Public Class frmModbusRtu
     End Sub
 
     ''' <summary>
-    ''' Downloads an application image using frames whose first byte is RS232_CFG_LEN_VER201 and
+    ''' Downloads an application image using frames whose first byte is 1A and
     ''' whose second byte is the step number. Step 1 reads the serial number, step 2 sends the
     ''' length, step 3 sends 64-byte chunks and step 4 is the write command. Each step clears
     ''' inBufIndex, writes, then polls in 1 ms steps until enough bytes arrive or its tick limit is
@@ -144,7 +144,7 @@ Partial Public Class frmModbusRtu
 
         ' The step 1 frame is the header byte, command 1, then six zero bytes.
         ReDim sndBUF(8 - 1)
-        sndBUF(0) = RS232_CFG_LEN_VER201 'CFG_LEN_VER201
+        sndBUF(0) = &H1A
         sndBUF(1) = 1I
         len1 = Length
         sndBUF(2) = 0
@@ -163,12 +163,12 @@ Partial Public Class frmModbusRtu
         For i = 1 To 2000
             Threading.Thread.Sleep(1) : Windows.Forms.Application.DoEvents()
             RecWaitTimer = RecWaitTimer + 1
-            If (RecWaitTimer >= READ_BUFFER_SIZE) Then
+            If (RecWaitTimer >= 1000) Then
                 VB.MsgBox("down Device app over time1!")
                 Return (False)
             End If
             If (inBufIndex >= 13) Then
-                If ((inBuf(0) = RS232_CFG_LEN_VER201) And (inBuf(1) = 1I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 1I)) Then
                     For iTimeoutCnter1 = 0 To 10
                         ' The eleven bytes after the header are taken as characters and appended
                         ' to mdeviceSn.
@@ -183,7 +183,7 @@ Partial Public Class frmModbusRtu
             End If
         Next i
 
-        sndBUF(0) = RS232_CFG_LEN_VER201 'CFG_LEN_VER201
+        sndBUF(0) = &H1A
         sndBUF(1) = 2I
         len1 = Length
         ' The image length goes out as four bytes, least significant first: 1000 (0x3E8) becomes
@@ -211,7 +211,7 @@ Partial Public Class frmModbusRtu
                 Return (False)
             End If
             If (inBufIndex >= 8) Then
-                If ((inBuf(0) = RS232_CFG_LEN_VER201) And (inBuf(1) = 2I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 2I)) Then
                 Else
                     VB.MsgBox("down Device app back Fault1!")
                     Return (False)
@@ -236,7 +236,7 @@ Partial Public Class frmModbusRtu
         ' byte, 3, a count byte, then up to 64 image bytes. For a Length of 1000, passes 0 to 14
         ' carry 64 bytes each and pass 15 carries the last 40.
         For TimeoutCnter1 = 0 To (Length \ SendDataLen)
-            sndBUF(0) = RS232_CFG_LEN_VER201 'CFG_LEN_VER201
+            sndBUF(0) = &H1A
             sndBUF(1) = 3I
             If (Length - SendDataLen) > (TimeoutCnter1 * SendDataLen) Then
                 sndBUF(2) = SendDataLen
@@ -264,7 +264,7 @@ Partial Public Class frmModbusRtu
                 ' starting with the same two header bytes.
                 If (inBufIndex >= SendDataLen + 5) Then
 
-                    If ((inBuf(0) = RS232_CFG_LEN_VER201) And (inBuf(1) = 3I)) Then
+                    If ((inBuf(0) = &H1A) And (inBuf(1) = 3I)) Then
                         Exit For
                     Else
                         VB.MsgBox("down Device app back Fault 2-" + TimeoutCnter1.ToString)
@@ -285,10 +285,10 @@ Partial Public Class frmModbusRtu
         Next TimeoutCnter1
 
         '***********************WRITE COMMAND *********************
-        Threading.Thread.Sleep(READ_BUFFER_SIZE) : Windows.Forms.Application.DoEvents()
+        Threading.Thread.Sleep(1000) : Windows.Forms.Application.DoEvents()
 
         ReDim sndBUF(8 - 1)
-        sndBUF(0) = RS232_CFG_LEN_VER201 'CFG_LEN_VER201
+        sndBUF(0) = &H1A
         sndBUF(1) = 4I
         len1 = Length
         sndBUF(2) = len1 Mod 256
@@ -314,7 +314,7 @@ Partial Public Class frmModbusRtu
                 Return (False)
             End If
             If (inBufIndex >= 8) Then
-                If ((inBuf(0) = RS232_CFG_LEN_VER201) And (inBuf(1) = 4I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 4I)) Then
                     Exit For
                 Else
                     VB.MsgBox("down Device app back Fault 3!")

@@ -283,8 +283,8 @@ Partial Public Class frmModbusRtu
     ''' </summary>
     Private Sub btnDownLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownLoad.Click
         If (ListViewRec.Items.Count > 0) Then
-            ' Sleep takes milliseconds, so this pauses READ_BUFFER_SIZE ms before the frame.
-            Threading.Thread.Sleep(READ_BUFFER_SIZE)
+            ' Sleep takes milliseconds, so this pauses one second before the frame.
+            Threading.Thread.Sleep(1000)
             DownLoadRec()
             ' RecOK is cleared after the send and before the wait, so a flag left over from an
             ' earlier reply cannot end this wait.
@@ -292,7 +292,7 @@ Partial Public Class frmModbusRtu
             If Not Wait("Download Data Fault..2") Then Return
         End If
         If (ListViewSend.Items.Count > 0) Then
-            Threading.Thread.Sleep(READ_BUFFER_SIZE)
+            Threading.Thread.Sleep(1000)
             DownLoadSend()
             RecOK = False
             If Not Wait("Download Data Fault..3") Then Return
