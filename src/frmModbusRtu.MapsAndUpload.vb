@@ -27,7 +27,7 @@ Partial Public Class frmModbusRtu
 
         ' The count is written before any line is checked. On failure, mBuf already holds the new
         ' count and possibly part of the records.
-        mBuf(bStart) = CByte(m.Length)
+        mBuf(bStart) = m.Length
         Try
             For i = 0 To m.Length - 1
                 If m(i).Substring(m(i).Length - 1) = vbCr Then
@@ -160,7 +160,7 @@ Partial Public Class frmModbusRtu
             Return 0
         End If
 
-        mBuf(bStart) = CByte(m.Length)
+        mBuf(bStart) = m.Length
         Try
             For i = 0 To m.Length - 1
                 If m(i).Substring(m(i).Length - 1) = vbCr Then
@@ -649,10 +649,10 @@ Partial Public Class frmModbusRtu
                                 Case 3
                                     k += 1
                                     ' Low byte first: 00 C2 01 00 gives 0x0001C200 = 115200.
-                                    lBaud = CLng(readBuffer(k + 3))
-                                    lBaud = CLng(lBaud * 256 + CLng(readBuffer(k + 2)))
-                                    lBaud = CLng(lBaud * 256 + CLng(readBuffer(k + 1)))
-                                    lBaud = CLng(lBaud * 256 + CLng(readBuffer(k)))
+                                    lBaud = readBuffer(k + 3)
+                                    lBaud = lBaud * 256 + readBuffer(k + 2)
+                                    lBaud = lBaud * 256 + readBuffer(k + 1)
+                                    lBaud = lBaud * 256 + readBuffer(k)
                                     k = k + 3
                                     ' Item indexes follow the order built in newListViewComm: 0
                                     ' baud, 1 parity, 2 byte size, 3 stop bits, 4 CAN.
@@ -660,10 +660,10 @@ Partial Public Class frmModbusRtu
 
                                 Case 4
                                     k += 1
-                                    lByteSize = CLng(readBuffer(k + 3))
-                                    lByteSize = CLng(lByteSize * 256 + CLng(readBuffer(k + 2)))
-                                    lByteSize = CLng(lByteSize * 256 + CLng(readBuffer(k + 1)))
-                                    lByteSize = CLng(lByteSize * 256 + CLng(readBuffer(k)))
+                                    lByteSize = readBuffer(k + 3)
+                                    lByteSize = lByteSize * 256 + readBuffer(k + 2)
+                                    lByteSize = lByteSize * 256 + readBuffer(k + 1)
+                                    lByteSize = lByteSize * 256 + readBuffer(k)
                                     k = k + 3
                                     ListViewComm.Items.Item(2).SubItems.Item(1).Text = lByteSize
                                     ' Parity is not read from the reply. It is set to "N" whenever
@@ -672,19 +672,19 @@ Partial Public Class frmModbusRtu
 
                                 Case 5
                                     k += 1
-                                    lStopBits = CLng(readBuffer(k + 3))
-                                    lStopBits = CLng(lStopBits * 256 + CLng(readBuffer(k + 2)))
-                                    lStopBits = CLng(lStopBits * 256 + CLng(readBuffer(k + 1)))
-                                    lStopBits = CLng(lStopBits * 256 + CLng(readBuffer(k)))
+                                    lStopBits = readBuffer(k + 3)
+                                    lStopBits = lStopBits * 256 + readBuffer(k + 2)
+                                    lStopBits = lStopBits * 256 + readBuffer(k + 1)
+                                    lStopBits = lStopBits * 256 + readBuffer(k)
                                     k = k + 3
                                     ListViewComm.Items.Item(3).SubItems.Item(1).Text = lStopBits.ToString
 
                                 Case 6
                                     k += 1
-                                    lCAN = CLng(readBuffer(k + 3))
-                                    lCAN = CLng(lCAN * 256 + CLng(readBuffer(k + 2)))
-                                    lCAN = CLng(lCAN * 256 + CLng(readBuffer(k + 1)))
-                                    lCAN = CLng(lCAN * 256 + CLng(readBuffer(k)))
+                                    lCAN = readBuffer(k + 3)
+                                    lCAN = lCAN * 256 + readBuffer(k + 2)
+                                    lCAN = lCAN * 256 + readBuffer(k + 1)
+                                    lCAN = lCAN * 256 + readBuffer(k)
 
                                     k = k + 3
                                     ListViewComm.Items.Item(4).SubItems.Item(1).Text = lCAN.ToString

@@ -67,11 +67,11 @@ Partial Public Class frmModbusRtu
             With moRS232
                 .Port = mComNum '串口号
                 ' Port settings are fixed at 115200 baud, 8 data bits, 1 stop bit and no parity.
-                .BaudRate = Int32.Parse("115200")
+                .BaudRate = 115200
                 .DataBit = 8
                 .StopBit = Rs232.DataStopBit.StopBit_1
                 .Parity = Rs232.DataParity.Parity_None
-                .Timeout = Int32.Parse("50")
+                .Timeout = 50
             End With
             moRS232.Open()
             ' DTR and RTS are driven low after opening.
@@ -232,7 +232,7 @@ Partial Public Class frmModbusRtu
                                         ' Baud arrives lowest byte first. Bytes 20 A1 07 00 give
                                         ' 0x0007A120 = 500000, which is shown below in decimal,
                                         ' as the set button reads the box.
-                                        baud = CType(readBuffer(ip_index + 3), Long)
+                                        baud = readBuffer(ip_index + 3)
                                         baud = baud * 256 + readBuffer(ip_index + 2)
                                         baud = baud * 256 + readBuffer(ip_index + 1)
                                         baud = baud * 256 + readBuffer(ip_index + 0)
@@ -330,7 +330,7 @@ Partial Public Class frmModbusRtu
         sendBytes(ip_index + 1) = 5
         sendBytes(ip_index + 2) = 6
         ' Val parses the box as a decimal number.
-        Dim baud As ULong = CType(Val(txtCanBaud.Text), ULong)
+        Dim baud As ULong = Val(txtCanBaud.Text)
         For i = 0 To 3
             ' Splits the baud into four bytes, lowest first, so 500000 goes out as 20 A1 07 00.
             sendBytes(ip_index + 3 + i) = (baud \ (256 ^ i)) Mod 256
@@ -462,7 +462,7 @@ Partial Public Class frmModbusRtu
                                         ip_index = ip_index + 3
                                     Case 6
                                         ip_index = ip_index + 1
-                                        baud = CType(readBuffer(ip_index + 3), Long)
+                                        baud = readBuffer(ip_index + 3)
                                         baud = baud * 256 + readBuffer(ip_index + 2)
                                         baud = baud * 256 + readBuffer(ip_index + 1)
                                         baud = baud * 256 + readBuffer(ip_index + 0)
@@ -597,7 +597,7 @@ Partial Public Class frmModbusRtu
                                         ip_index = ip_index + 3
                                     Case 6
                                         ip_index = ip_index + 1
-                                        baud = CType(readBuffer(ip_index + 3), Long)
+                                        baud = readBuffer(ip_index + 3)
                                         baud = baud * 256 + readBuffer(ip_index + 2)
                                         baud = baud * 256 + readBuffer(ip_index + 1)
                                         baud = baud * 256 + readBuffer(ip_index + 0)

@@ -19,7 +19,7 @@ Partial Public Class frmModbusRtu
         str = str.ToUpper()
         ' Tokens are split on single spaces and stored last token first: "11 22 33 44" puts 44 at
         ' mCFG(10) and 11 at mCFG(13). Bytes stored before a bad token stay in mCFG.
-        HexArray = str.Trim(" ").Split(CChar(" "))
+        HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
         j = 0
@@ -52,7 +52,7 @@ Partial Public Class frmModbusRtu
         Dim j As Byte
         str = txtFilterMask.Text
         str = str.ToUpper()
-        HexArray = str.Trim(" ").Split(CChar(" "))
+        HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
         j = 0
@@ -77,7 +77,7 @@ Partial Public Class frmModbusRtu
 
         str = txtFilterID.Text
         str = str.ToUpper()
-        HexArray = str.Trim(" ").Split(CChar(" "))
+        HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
         j = 0
@@ -145,7 +145,7 @@ Partial Public Class frmModbusRtu
         ' The step 1 frame is the header byte, command 1, then six zero bytes.
         ReDim sndBUF(8 - 1)
         sndBUF(0) = &H1A
-        sndBUF(1) = 1I
+        sndBUF(1) = 1
         len1 = Length
         sndBUF(2) = 0
         sndBUF(3) = 0
@@ -168,7 +168,7 @@ Partial Public Class frmModbusRtu
                 Return (False)
             End If
             If (inBufIndex >= 13) Then
-                If ((inBuf(0) = &H1A) And (inBuf(1) = 1I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 1)) Then
                     For iTimeoutCnter1 = 0 To 10
                         ' The eleven bytes after the header are taken as characters and appended
                         ' to mdeviceSn.
@@ -184,7 +184,7 @@ Partial Public Class frmModbusRtu
         Next i
 
         sndBUF(0) = &H1A
-        sndBUF(1) = 2I
+        sndBUF(1) = 2
         len1 = Length
         ' The image length goes out as four bytes, least significant first: 1000 (0x3E8) becomes
         ' E8 03 00 00.
@@ -211,7 +211,7 @@ Partial Public Class frmModbusRtu
                 Return (False)
             End If
             If (inBufIndex >= 8) Then
-                If ((inBuf(0) = &H1A) And (inBuf(1) = 2I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 2)) Then
                 Else
                     VB.MsgBox("down Device app back Fault1!")
                     Return (False)
@@ -237,7 +237,7 @@ Partial Public Class frmModbusRtu
         ' carry 64 bytes each and pass 15 carries the last 40.
         For TimeoutCnter1 = 0 To (Length \ SendDataLen)
             sndBUF(0) = &H1A
-            sndBUF(1) = 3I
+            sndBUF(1) = 3
             If (Length - SendDataLen) > (TimeoutCnter1 * SendDataLen) Then
                 sndBUF(2) = SendDataLen
             Else
@@ -264,7 +264,7 @@ Partial Public Class frmModbusRtu
                 ' starting with the same two header bytes.
                 If (inBufIndex >= SendDataLen + 5) Then
 
-                    If ((inBuf(0) = &H1A) And (inBuf(1) = 3I)) Then
+                    If ((inBuf(0) = &H1A) And (inBuf(1) = 3)) Then
                         Exit For
                     Else
                         VB.MsgBox("down Device app back Fault 2-" + TimeoutCnter1.ToString)
@@ -289,7 +289,7 @@ Partial Public Class frmModbusRtu
 
         ReDim sndBUF(8 - 1)
         sndBUF(0) = &H1A
-        sndBUF(1) = 4I
+        sndBUF(1) = 4
         len1 = Length
         sndBUF(2) = len1 Mod 256
         len1 = len1 \ 256
@@ -314,7 +314,7 @@ Partial Public Class frmModbusRtu
                 Return (False)
             End If
             If (inBufIndex >= 8) Then
-                If ((inBuf(0) = &H1A) And (inBuf(1) = 4I)) Then
+                If ((inBuf(0) = &H1A) And (inBuf(1) = 4)) Then
                     Exit For
                 Else
                     VB.MsgBox("down Device app back Fault 3!")
@@ -344,11 +344,11 @@ Partial Public Class frmModbusRtu
                 .Port = gComNum
                 ' Even parity with 8 data bits; the device side must use the same framing, or
                 ' every byte fails parity.
-                .BaudRate = Integer.Parse("57600")
+                .BaudRate = 57600
                 .DataBit = 8
                 .StopBit = Rs232.DataStopBit.StopBit_1
                 .Parity = Rs232.DataParity.Parity_Even
-                .Timeout = Integer.Parse("100")
+                .Timeout = 100
             End With
 
             moRS232.Open()
@@ -368,7 +368,7 @@ Partial Public Class frmModbusRtu
         ReDim m_TXBUFFER(0)
         Labstate.BackColor = Color.Yellow
         ' A lone 0x7F is sent, and one reply byte is awaited, before any erase or write command.
-        m_TXBUFFER(0) = &H7FI
+        m_TXBUFFER(0) = &H7F
         SendBinData(m_TXBUFFER, 1, 1)
         Labstate.Text = "Connect ok"
     End Sub
@@ -489,12 +489,12 @@ Partial Public Class frmModbusRtu
         Dim j As Integer
         ReDim m_TXBUFFER(2)
         '!@# earse whole flash
-        m_TXBUFFER(0) = &H43I
-        m_TXBUFFER(1) = &HBCI
+        m_TXBUFFER(0) = &H43
+        m_TXBUFFER(1) = &HBC
         SendBinData(m_TXBUFFER, 2, 1)
 
-        m_TXBUFFER(0) = &HFFI
-        m_TXBUFFER(1) = &H0I
+        m_TXBUFFER(0) = &HFF
+        m_TXBUFFER(1) = &H0
         SendBinData(m_TXBUFFER, 2, 1)
 
         Labstate.Text = "Earse flash ok"
@@ -505,8 +505,8 @@ Partial Public Class frmModbusRtu
         For i = 0 To BAnk
             '!@#Send write command
             ReDim m_TXBUFFER(2)
-            m_TXBUFFER(0) = &H31I
-            m_TXBUFFER(1) = &HCEI
+            m_TXBUFFER(0) = &H31
+            m_TXBUFFER(1) = &HCE
             SendBinData(m_TXBUFFER, 2, 1)
 
             '!@#Send addr&len&check
@@ -514,10 +514,10 @@ Partial Public Class frmModbusRtu
             ' The address frame is four address bytes followed by their XOR. It reads 08, i \ 256,
             ' i Mod 256, 00, so bank 3 becomes 08 00 03 00 with checksum 0B, and each bank lies
             ' 256 bytes past the last.
-            m_TXBUFFER(0) = 8I
+            m_TXBUFFER(0) = 8
             m_TXBUFFER(1) = i \ 256
             m_TXBUFFER(2) = (i Mod 256)
-            m_TXBUFFER(3) = 0I
+            m_TXBUFFER(3) = 0
             m_TXBUFFER(4) = Crccalc(m_TXBUFFER, 4)
             SendBinData(m_TXBUFFER, 5, 1)
             '!@#Send data
@@ -525,9 +525,9 @@ Partial Public Class frmModbusRtu
             ReDim m_TXBUFFER(0)
             ' The 0xFF byte goes out ahead of the 256 data bytes and is part of the checksum,
             ' which is why bxor starts at 0xFF rather than 0.
-            m_TXBUFFER(0) = &HFFI
-            SendBinData(m_TXBUFFER, 1 * 1, 0)
-            bxor = &HFFI
+            m_TXBUFFER(0) = &HFF
+            SendBinData(m_TXBUFFER, 1, 0)
+            bxor = &HFF
             ' Data bytes go out one per call with RXLEN 0, so none of them waits for a reply. Only
             ' the checksum byte after the loop does.
             For j = 0 To 255
@@ -552,17 +552,17 @@ Partial Public Class frmModbusRtu
         '!@#Send jump command
         If CheckJUMP.Checked Then
             ReDim m_TXBUFFER(1)
-            m_TXBUFFER(0) = &H21I
-            m_TXBUFFER(1) = &HDEI
+            m_TXBUFFER(0) = &H21
+            m_TXBUFFER(1) = &HDE
             SendBinData(m_TXBUFFER, 2, 1)
 
             ReDim m_TXBUFFER(4)
-            m_TXBUFFER(0) = &H8I
-            m_TXBUFFER(1) = &H0I
-            m_TXBUFFER(2) = &H0I
-            m_TXBUFFER(3) = &H0I
+            m_TXBUFFER(0) = &H8
+            m_TXBUFFER(1) = &H0
+            m_TXBUFFER(2) = &H0
+            m_TXBUFFER(3) = &H0
             ' This is the XOR of the four address bytes 08 00 00 00.
-            m_TXBUFFER(4) = &H8I
+            m_TXBUFFER(4) = &H8
             SendBinData(m_TXBUFFER, 5, 1)
         End If
         Progresswrite.Value = Progresswrite.Maximum
@@ -574,8 +574,8 @@ Partial Public Class frmModbusRtu
     Private Sub btnUnReadProtect_Click(sender As System.Object, e As System.EventArgs) Handles btnUnReadProtect.Click
         Dim m_TXBUFFER() As Byte
         ReDim m_TXBUFFER(1)
-        m_TXBUFFER(0) = &H92I
-        m_TXBUFFER(1) = &H6DI
+        m_TXBUFFER(0) = &H92
+        m_TXBUFFER(1) = &H6D
         SendBinData(m_TXBUFFER, 2, 1)
         Labstate.Text = "un read ok"
     End Sub
@@ -583,8 +583,8 @@ Partial Public Class frmModbusRtu
     Private Sub btnSetReadProtect_Click(sender As System.Object, e As System.EventArgs) Handles btnSetReadProtect.Click
         Dim m_TXBUFFER() As Byte
         ReDim m_TXBUFFER(1)
-        m_TXBUFFER(0) = &H82I
-        m_TXBUFFER(1) = &H7DI
+        m_TXBUFFER(0) = &H82
+        m_TXBUFFER(1) = &H7D
         SendBinData(m_TXBUFFER, 2, 1)
         Labstate.Text = "set read ok"
     End Sub
@@ -592,7 +592,7 @@ Partial Public Class frmModbusRtu
         ' The network mode index (0 to 3) is stored as is and decides which address and WiFi
         ' fields can be edited. Modes 0 and 3 also switch dhcpc.
         mCFG(44) = netmode.SelectedIndex
-        If mCFG(44) = &H0I Then
+        If mCFG(44) = &H0 Then
             netip.Enabled = False
             netwangguan.Enabled = False
             netyanma.Enabled = False
@@ -605,7 +605,7 @@ Partial Public Class frmModbusRtu
             dhcpc.SelectedIndex = 1
         End If
 
-        If mCFG(44) = &H1I Then
+        If mCFG(44) = &H1 Then
             netip.Enabled = True
             netwangguan.Enabled = True
             netyanma.Enabled = True
@@ -617,7 +617,7 @@ Partial Public Class frmModbusRtu
             netshuoming.Text = "以太网模式下WAN口设置静态IP"
         End If
 
-        If (mCFG(44) = &H2I) Then
+        If (mCFG(44) = &H2) Then
             netip.Enabled = True
             netwangguan.Enabled = True
             netyanma.Enabled = True
@@ -628,7 +628,7 @@ Partial Public Class frmModbusRtu
             remoteWifiPass.Enabled = True
             netshuoming.Text = "WiFi-STA(无线网卡)模式下WAN口不可用"
         End If
-        If (mCFG(44) = &H3I) Then
+        If (mCFG(44) = &H3) Then
             netip.Enabled = True
             netwangguan.Enabled = True
             netyanma.Enabled = True
