@@ -100,7 +100,7 @@ Partial Public Class frmModbusRtu
             Dim ReadPath As String = OpenFileDialog1.FileName
             Using fs As System.IO.FileStream = System.IO.File.OpenRead(ReadPath)
                 length = fs.Length
-                Dim rdlen As Integer = fs.Read(buf, 0, length)
+                fs.Read(buf, 0, length)
             End Using
         Else
             Return False

@@ -14,10 +14,8 @@ Partial Public Class frmModbusRtu
 
         bStart = start
 
-        Dim sTemp As String
-        sTemp = strTemp
         Dim m As String()
-        m = sTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        m = strTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         bTemp = m.Length
 
         ' Blank lines are left out. No line, or more than 32, returns 0 without touching mBuf.
@@ -150,10 +148,8 @@ Partial Public Class frmModbusRtu
 
         bStart = start
 
-        Dim sTemp As String
-        sTemp = strTemp
         Dim m As String()
-        m = sTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        m = strTemp.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         bTemp = m.Length
 
         If m.Length > 32 Or m.Length = 0 Then
@@ -228,7 +224,6 @@ Partial Public Class frmModbusRtu
     ''' </summary>
     Public Function MapValueToStr2(ByVal mLen As Integer, ByVal rbuf() As Byte, ByVal start As Int16) As String
         Dim r As Integer
-        Dim j As String
         Dim bStart As Integer
 
         MapValueToStr2 = ""
@@ -712,7 +707,6 @@ Partial Public Class frmModbusRtu
     ''' </summary>
     Public Function MapValueToRec(ByVal mLen As Integer, ByVal rbuf() As Byte, ByVal start As Int16) As String
         Dim r As Integer
-        Dim j As String
         Dim bStart As Integer
 
         MapValueToRec = ""

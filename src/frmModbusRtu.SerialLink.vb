@@ -242,9 +242,7 @@ Partial Public Class frmModbusRtu
                         End Select
                     Loop
                 Case 2
-                    Dim mapLen As Integer = readBuffer(14)
                 Case 3
-                    Dim mapLen1 As Integer = readBuffer(14)
             End Select
 
             txtIP.Text = ip_str
@@ -476,7 +474,6 @@ Partial Public Class frmModbusRtu
                     ' The entry count is at 14 and the entries start at 15.
                     txtRecMap.Text = MapValueToStr(mapLen, readBuffer, 15)
                 Case 3
-                    Dim mapLen1 As Integer = readBuffer(14)
             End Select
         End If
     End Sub
@@ -607,7 +604,6 @@ Partial Public Class frmModbusRtu
                         End Select
                     Loop
                 Case 2
-                    Dim mapLen As Integer = readBuffer(14)
                 Case 3
                     Dim mapLen1 As Integer = readBuffer(14)
                     ' The send map uses MapValueToStr2 with the same offsets: count at 14, entries

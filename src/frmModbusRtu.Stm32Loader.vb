@@ -13,7 +13,6 @@ Partial Public Class frmModbusRtu
         Dim str As String
         Dim HexArray() As String
         Dim i, len As Integer
-        Dim j As Byte
 
         str = txtSendSign.Text
         str = str.ToUpper()
@@ -22,14 +21,11 @@ Partial Public Class frmModbusRtu
         HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
-        j = 0
-
         ' At most the last four tokens are taken, so none runs on past index 13 into the filter
         ' mode and enable bytes.
         For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 mCFG(10 + i) = HexToDec(HexArray(len - 1 - i))
-                j += 1
             Else
                 VB.MsgBox("数据格式错误！")
                 Exit Sub
@@ -49,19 +45,15 @@ Partial Public Class frmModbusRtu
         Dim str As String
         Dim HexArray() As String
         Dim i, len As Integer
-        Dim j As Byte
         str = txtFilterMask.Text
         str = str.ToUpper()
         HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
-        j = 0
-
         For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 ' Same reversed order as the send ID: the last token lands at mCFG(16).
                 mCFG(16 + i) = HexToDec(HexArray(len - 1 - i))
-                j += 1
             Else
                 VB.MsgBox("数据格式错误！")
                 Exit Sub
@@ -73,21 +65,17 @@ Partial Public Class frmModbusRtu
         Dim str As String
         Dim HexArray() As String
         Dim i, len As Integer
-        Dim j As Byte
 
         str = txtFilterID.Text
         str = str.ToUpper()
         HexArray = str.Trim(" ").Split(" "c)
         len = HexArray.Length
 
-        j = 0
-
         For i = 0 To Math.Min(len, 4) - 1
             If CHKdat(HexArray(len - 1 - i)) Then
                 ' The last token lands at mCFG(20); the ID field starts right after the four mask
                 ' bytes.
                 mCFG(20 + i) = HexToDec(HexArray(len - 1 - i))
-                j += 1
             Else
                 VB.MsgBox("数据格式错误！")
                 Exit Sub
@@ -121,8 +109,8 @@ Partial Public Class frmModbusRtu
     ''' </summary>
     Public Function downStm32App() As Boolean
         Dim buf(1024 * 40) As Byte
-        Dim retval, iTimeoutCnter1, i As Integer
-        Dim Length, readLength As Integer
+        Dim tick, j, i As Integer
+        Dim Length As Integer
         Dim len1 As Long
         Dim sndBUF() As Byte
         Dim filename As String
@@ -136,7 +124,7 @@ Partial Public Class frmModbusRtu
             filename = OpenFileDialog1.FileName
             Using fs As FileStream = File.OpenRead(filename)
                 Length = fs.Length
-                readLength = fs.Read(buf, 0, Length)
+                fs.Read(buf, 0, Length)
             End Using
         Else
             Return (False)
@@ -169,11 +157,11 @@ Partial Public Class frmModbusRtu
             End If
             If (inBufIndex >= 13) Then
                 If ((inBuf(0) = &H1A) And (inBuf(1) = 1)) Then
-                    For iTimeoutCnter1 = 0 To 10
+                    For j = 0 To 10
                         ' The eleven bytes after the header are taken as characters and appended
                         ' to mdeviceSn.
-                        mdeviceSn = mdeviceSn + Chr(inBuf(2 + iTimeoutCnter1))
-                    Next iTimeoutCnter1
+                        mdeviceSn = mdeviceSn + Chr(inBuf(2 + j))
+                    Next j
                     VB.MsgBox(mdeviceSn)
                 Else
                     VB.MsgBox("down Device app back Fault1!")
@@ -220,11 +208,9 @@ Partial Public Class frmModbusRtu
             End If
         Next i
 
-        Dim TimeoutCnter1 As Integer
-        Dim TimeoutLastcnt As UInt16
+        Dim chunk As Integer
         Dim SendDataLen As Byte
         Dim lastdata As Byte
-        TimeoutLastcnt = 0
         lastdata = 0
 
         SendDataLen = &H40
@@ -235,29 +221,29 @@ Partial Public Class frmModbusRtu
         ' Runs at most Length \ 64 + 1 times, and each pass sends one 69-byte frame: the header
         ' byte, 3, a count byte, then up to 64 image bytes. For a Length of 1000, passes 0 to 14
         ' carry 64 bytes each and pass 15 carries the last 40.
-        For TimeoutCnter1 = 0 To (Length \ SendDataLen)
+        For chunk = 0 To (Length \ SendDataLen)
             sndBUF(0) = &H1A
             sndBUF(1) = 3
-            If (Length - SendDataLen) > (TimeoutCnter1 * SendDataLen) Then
+            If (Length - SendDataLen) > (chunk * SendDataLen) Then
                 sndBUF(2) = SendDataLen
             Else
-                sndBUF(2) = Length - TimeoutCnter1 * SendDataLen
+                sndBUF(2) = Length - chunk * SendDataLen
                 lastdata = 1
             End If
 
             For iLen = 0 To (sndBUF(2) - 1)
-                sndBUF(3 + iLen) = buf(iLen + TimeoutCnter1 * (SendDataLen))
+                sndBUF(3 + iLen) = buf(iLen + chunk * (SendDataLen))
             Next
 
             inBufIndex = 0
             moRS232.PurgeBuffer(Rs232.PurgeBuffers.TxClear)
             moRS232.Write(sndBUF)
             RecWaitTimer = 0
-            For retval = 1 To 1000
+            For tick = 1 To 1000
                 Threading.Thread.Sleep(1) : Windows.Forms.Application.DoEvents()
                 RecWaitTimer = RecWaitTimer + 1
                 If (RecWaitTimer >= 500) Then
-                    VB.MsgBox("down Device app over time 2-" + TimeoutCnter1.ToString)
+                    VB.MsgBox("down Device app over time 2-" + chunk.ToString)
                     Return (False)
                 End If
                 ' Each chunk is answered by a reply at least as long as the frame (69 bytes),
@@ -267,11 +253,11 @@ Partial Public Class frmModbusRtu
                     If ((inBuf(0) = &H1A) And (inBuf(1) = 3)) Then
                         Exit For
                     Else
-                        VB.MsgBox("down Device app back Fault 2-" + TimeoutCnter1.ToString)
+                        VB.MsgBox("down Device app back Fault 2-" + chunk.ToString)
                         Return (False)
                     End If
                 End If
-            Next retval
+            Next tick
 
             ' There is a 100 ms pause after every acknowledged chunk, so a 1000-byte image spends
             ' at least 1.6 s here across its 16 chunks.
@@ -280,9 +266,9 @@ Partial Public Class frmModbusRtu
             ' Leaving before the progress update matters. For an image under 64 bytes, Length \
             ' SendDataLen is 0, and the only pass exits here before that division is reached.
             If (lastdata = 1) Then Exit For
-            ProgressBar1.Value = (TimeoutCnter1 * 100) / (Length \ SendDataLen)
+            ProgressBar1.Value = (chunk * 100) / (Length \ SendDataLen)
             labProcess.Text = ProgressBar1.Value.ToString & "%"
-        Next TimeoutCnter1
+        Next chunk
 
         '***********************WRITE COMMAND *********************
         Threading.Thread.Sleep(1000) : Windows.Forms.Application.DoEvents()

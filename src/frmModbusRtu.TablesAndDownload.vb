@@ -332,7 +332,6 @@ Partial Public Class frmModbusRtu
         mdata(11) = &H0  '0x00
         mdata(12) = &H1 '0x01
         mdata(13) = &H0
-        start = 0
         start = 13
 
         mdata(start + 1) = &H5
@@ -458,7 +457,6 @@ Partial Public Class frmModbusRtu
         mdata(11) = &H0  '0x00
         mdata(12) = &H2 '0x02
         Dim len As Integer
-        len = 0
         len = GetMapValue(Me.listRecToStr, mdata, 13)
         ' When GetMapValue returns 0, nothing is sent, but btnDownLoad_Click still waits and shows
         ' its fault message after the timeout.
@@ -486,7 +484,6 @@ Partial Public Class frmModbusRtu
         mdata(11) = &H0  '0x00
         mdata(12) = &H3 '0x03
         Dim len As Integer
-        len = 0
         len = GetMapValue2(Me.listSendToStr, mdata, 13)
         ' Same rule as for the receive table: a length of 0 sends nothing.
         If (len = 0) Then
@@ -566,7 +563,6 @@ Partial Public Class frmModbusRtu
 
     Private Sub btnSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveAs.Click
         Dim s As String
-        s = ""
         s = "[Setting]" + vbCrLf
         ' Saves ListViewComm rows 0, 2, 3 and 4, the same rows the download sends.
         s += "RS233/485 Baud=" + ListViewComm.Items(0).SubItems(1).Text + vbCrLf
