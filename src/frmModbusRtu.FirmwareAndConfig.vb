@@ -1,7 +1,7 @@
 Partial Public Class frmModbusRtu
     Inherits Form
 
-    Private Sub btnOpen_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Filter = "All files (*.cfg)|*.cfg"
         OpenFileDialog1.FilterIndex = 2

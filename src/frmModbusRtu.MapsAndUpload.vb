@@ -428,7 +428,7 @@ Partial Public Class frmModbusRtu
     End Sub
 
 
-    Private Sub btnConnect_Click_1(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnConnect.Click
+    Private Sub btnConnect_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles btnConnect.Click
         TreeViewDevices.Nodes.Clear()
         dlgConnect.cmbDeviceType.SelectedIndex = 0
         If dlgConnect.ShowDialog() = Windows.Forms.DialogResult.OK Then

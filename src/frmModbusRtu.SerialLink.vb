@@ -260,7 +260,7 @@ Partial Public Class frmModbusRtu
             moRS232.Close()
         End If
     End Sub
-    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmModbusRtu_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PanelFirst.Dock = DockStyle.Fill '最大化子窗体
         mTcp = New TcpClient
         Panel12.Dock = DockStyle.Fill '最大化子窗体
@@ -613,7 +613,7 @@ Partial Public Class frmModbusRtu
         End If
     End Sub
 
-    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen1.Click
+    Private Sub btnOpen1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen1.Click
         OpenFileDialog1.InitialDirectory = Application.StartupPath
         OpenFileDialog1.Filter = "All files (*.*)|*.*"
 

@@ -574,7 +574,7 @@ Partial Public Class frmModbusRtu
         SendBinData(m_TXBUFFER, 2, 1)
         Labstate.Text = "set read ok"
     End Sub
-    Private Sub cmbMode_V3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netmode.SelectedIndexChanged
+    Private Sub netmode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles netmode.SelectedIndexChanged
         ' The network mode index (0 to 3) is stored as is and decides which address and WiFi
         ' fields can be edited. Modes 0 and 3 also switch dhcpc.
         mCFG(44) = netmode.SelectedIndex
@@ -628,7 +628,7 @@ Partial Public Class frmModbusRtu
         End If
         remoteWifiSSID.Enabled = True
     End Sub
-    Private Sub cmbRS232Baud_V3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles softCanBaud1.SelectedIndexChanged
+    Private Sub softCanBaud1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles softCanBaud1.SelectedIndexChanged
         ' Stores the list position, not the rate itself.
         mCFG(32) = (softCanBaud1.SelectedIndex)
     End Sub
