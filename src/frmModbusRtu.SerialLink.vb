@@ -654,7 +654,7 @@ Partial Public Class frmModbusRtu
     Function ReadFile(ByVal mfile As String) As String
         Dim strR As String = ""
         '创建一个文件流  
-        Dim fs As StreamReader = New StreamReader(labFileName.Text)
+        Dim fs As StreamReader = New StreamReader(mfile)
         strR = fs.ReadToEnd()
 
         '关闭文件  
