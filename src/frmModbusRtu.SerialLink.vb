@@ -14,7 +14,6 @@ Partial Public Class frmModbusRtu
     '--------------------------------------------------------
     Private Sub RecData_Thread()
         Dim lnRev As Byte()
-        Dim lnLen As Integer
         Dim i As Integer
         Do
             System.Threading.Thread.Sleep(1) '线程挂起1ms
