@@ -240,8 +240,6 @@ Partial Public Class frmModbusRtu
                                 End Select
                         End Select
                     Loop
-                Case 2
-                Case 3
             End Select
 
             txtIP.Text = ip_str
@@ -472,7 +470,6 @@ Partial Public Class frmModbusRtu
                     Dim mapLen As Integer = readBuffer(14)
                     ' The entry count is at 14 and the entries start at 15.
                     txtRecMap.Text = MapValueToStr(mapLen, readBuffer, 15)
-                Case 3
             End Select
         End If
     End Sub
@@ -602,7 +599,6 @@ Partial Public Class frmModbusRtu
                                 End Select
                         End Select
                     Loop
-                Case 2
                 Case 3
                     Dim mapLen1 As Integer = readBuffer(14)
                     ' The send map uses MapValueToStr2 with the same offsets: count at 14, entries

@@ -18,7 +18,8 @@ Partial Public Class frmModbusRtu
 
     Private inBuf(READ_BUFFER_SIZE) As Byte '串口接收缓冲区,最大1000字节的缓冲区
     ''' <summary>
-    ''' The next received byte goes at this index; inBuf(1000) holds 1001 bytes, indexes 0 to 1000.
+    ''' The next received byte goes at this index; inBuf holds READ_BUFFER_SIZE + 1 bytes,
+    ''' indexes 0 to READ_BUFFER_SIZE.
     ''' </summary>
     Private inBufIndex As Integer = 0 '在接收缓冲区中已经接收的数据长度
 
