@@ -95,6 +95,30 @@ Partial Public Class frmModbusRtu
         Return s
     End Function
 
+    ''' <summary>
+    ''' The four-byte CAN ID at start, stored lowest byte first, printed highest byte first in hex.
+    ''' Upper bytes that myHex renders as "00" are left out while no byte above them is printed,
+    ''' and the lowest byte is always printed: 23 01 00 00 gives "0123", 01 00 FF 18 gives
+    ''' "18FF0001".
+    ''' </summary>
+    Public Function MapIDToStr(ByVal rbuf() As Byte, ByVal start As Integer) As String
+        Dim rstr As String = ""
+        Dim tmpstr As String
+        tmpstr = myHex(rbuf(start + 3))
+        If tmpstr <> "00" Then
+            rstr = rstr + tmpstr
+        End If
+        tmpstr = myHex(rbuf(start + 2))
+        If tmpstr <> "00" Or rbuf(start + 3) <> 0 Then
+            rstr = rstr + tmpstr
+        End If
+        tmpstr = myHex(rbuf(start + 1))
+        If tmpstr <> "00" Or rbuf(start + 3) <> 0 Or rbuf(start + 2) <> 0 Then
+            rstr = rstr + tmpstr
+        End If
+        Return rstr + myHex(rbuf(start))
+    End Function
+
 
     Private Sub btnOpen2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen2.Click
 
@@ -230,22 +254,11 @@ Partial Public Class frmModbusRtu
 
         bStart = start
 
-        Dim sTemp As String
-        sTemp = ""
         With Me
 
             For r = 0 To mLen - 1
 
-                ' Upper ID bytes equal to 00 are left out while no byte above them is printed.
-                ' The lowest byte is always printed.
-                sTemp = myHex(rbuf(bStart + 3))
-                If Not sTemp = "00" Then MapValueToStr2 = MapValueToStr2 & sTemp
-                sTemp = myHex(rbuf(bStart + 2))
-                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Then MapValueToStr2 = MapValueToStr2 & sTemp
-                sTemp = myHex(rbuf(bStart + 1))
-                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Or rbuf(bStart + 2) <> 0 Then MapValueToStr2 = MapValueToStr2 & sTemp
-
-                MapValueToStr2 = MapValueToStr2 & myHex(rbuf(bStart)) & ","
+                MapValueToStr2 = MapValueToStr2 & MapIDToStr(rbuf, bStart) & ","
                 bStart = bStart + 4
                 ' Str puts a leading space before each non-negative number, so fields read like ",
                 ' 5".
@@ -713,23 +726,13 @@ Partial Public Class frmModbusRtu
 
         bStart = start
 
-        Dim sTemp As String
-        sTemp = ""
         With Me
             ' The list is cleared first, so Items.Item(r) is the row added in this pass.
             ListViewRec.Items.Clear()
 
             For r = 0 To mLen - 1
                 ListViewRec.Items.Add((r + 1).ToString)
-                MapValueToRec = ""
-                ' Upper ID bytes equal to 00 are dropped while no byte above them is printed.
-                sTemp = myHex(rbuf(bStart + 3))
-                If Not sTemp = "00" Then MapValueToRec = MapValueToRec & sTemp
-                sTemp = myHex(rbuf(bStart + 2))
-                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Then MapValueToRec = MapValueToRec & sTemp
-                sTemp = myHex(rbuf(bStart + 1))
-                If Not sTemp = "00" Or rbuf(bStart + 3) <> 0 Or rbuf(bStart + 2) <> 0 Then MapValueToRec = MapValueToRec & sTemp
-                MapValueToRec = MapValueToRec & myHex(rbuf(bStart))
+                MapValueToRec = MapIDToStr(rbuf, bStart)
                 bStart = bStart + 4
                 ListViewRec.Items.Item(r).SubItems.Add(Trim(MapValueToRec))
                 MapValueToRec = Str(rbuf(bStart))

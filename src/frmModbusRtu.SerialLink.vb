@@ -476,7 +476,6 @@ Partial Public Class frmModbusRtu
 
     Public Function MapValueToStr(ByVal mLen As Integer, ByVal rbuf As Byte(), ByVal start As Short) As String
         Dim rstr As String = ""
-        Dim tmpstr As String = ""
         Dim i As Integer
 
         If rbuf Is Nothing Then
@@ -489,24 +488,10 @@ Partial Public Class frmModbusRtu
         End If
 
         i = start
-        ' Each entry is eight bytes. First comes a four-byte id stored lowest byte first and
-        ' printed highest first in hex, with leading upper bytes that myHex renders as "00" left
-        ' out (23 01 00 00 gives "0123", 01 00 FF 18 gives "18FF0001"). Then come four single-byte
+        ' Each entry is eight bytes: a four-byte id as MapIDToStr prints it, then four single-byte
         ' values in decimal.
         For j = 0 To mLen - 1
-            tmpstr = myHex(rbuf(i + 3))
-            If tmpstr <> "00" Then
-                rstr = rstr + tmpstr
-            End If
-            tmpstr = myHex(rbuf(i + 2))
-            If tmpstr <> "00" Or rbuf(i + 3) <> 0 Then
-                rstr = rstr + tmpstr
-            End If
-            tmpstr = myHex(rbuf(i + 1))
-            If tmpstr <> "00" Or rbuf(i + 3) <> 0 Or rbuf(i + 2) <> 0 Then
-                rstr = rstr + tmpstr
-            End If
-            rstr = rstr + myHex(rbuf(i)) + ","
+            rstr = rstr + MapIDToStr(rbuf, i) + ","
             i = i + 4
             rstr = rstr + Str(rbuf(i)) + ","
             i = i + 1

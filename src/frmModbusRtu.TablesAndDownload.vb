@@ -20,30 +20,13 @@ Partial Public Class frmModbusRtu
     Public Function MapValueToSend(ByVal mLen As Integer, ByVal rbuf() As Byte, ByVal start As Short) As String
         Dim j As Integer
         Dim d As String
-        Dim ss As String
         d = ""
         j = start
-        ss = ""
 
         Me.ListViewSend.Items.Clear()
         For i As Integer = 0 To mLen - 1
             Me.ListViewSend.Items.Add((i + 1).ToString)
-            d = ""
-            ' The ID is shown most significant byte first. An upper byte whose hex is "00" is left
-            ' out while no byte above it is written, and the lowest byte is always written.
-            ss = myHex(rbuf(j + 3))
-            If (ss <> "00") Then
-                d = d & ss
-            End If
-            ss = myHex(rbuf(j + 2))
-            If (ss <> "00" Or rbuf(j + 3) <> 0) Then
-                d = d & ss
-            End If
-            ss = myHex(rbuf(j + 1))
-            If (ss <> "00" Or rbuf(j + 3) <> 0 Or rbuf(j + 2) <> 0) Then
-                d = d & ss
-            End If
-            d = d & myHex(rbuf(j))
+            d = MapIDToStr(rbuf, j)
             j = j + 4
             Me.ListViewSend.Items.Item(i).SubItems.Add(Trim(d))
             d = Str(rbuf(j))
